@@ -10,7 +10,7 @@ namespace LiveUpdate.Tests
     {
         static string Run(params string[] args)
         {
-            var exe = Path.Combine(System.AppDomain.CurrentDomain.BaseDirectory, "LiveUpdate.exe");
+            var exe = Path.Combine(System.AppDomain.CurrentDomain.BaseDirectory, "LiveUpdate.Exe");
             var info = new ProcessStartInfo("mono", "\"" + exe + "\" " + string.Join(" ", args)) { UseShellExecute = false, RedirectStandardOutput = true, RedirectStandardError = true };
             using (var p = Process.Start(info))
             {
