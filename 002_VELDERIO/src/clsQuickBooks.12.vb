@@ -291,6 +291,7 @@ Partial Public Class clsQuickBooks
         Dim InvPayQ As IReceivePaymentQuery
         Dim ReceivePaymentRetList As IReceivePaymentRetList
 
+        MsgRq.ClearRequests()
         InvPayQ = MsgRq.AppendReceivePaymentQueryRq()
 
         'Add the TxnID to the TxnIDList field

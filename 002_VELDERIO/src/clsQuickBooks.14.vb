@@ -339,7 +339,7 @@ Partial Public Class clsQuickBooks
 
                 ' The list is used only when the response is a service-item query and its detail
                 ' holds service items. Anything else leaves the combo box empty.
-                If ResponseType = ENResponseType.rtItemServiceQueryRs And ObjType = ENObjectType.otItemServiceRet Then
+                If ResponseType = ENResponseType.rtItemServiceQueryRs And ObjType = ENObjectType.otItemServiceRetList Then
 
                     ItemServiceRetList = Response.Detail
 
@@ -428,7 +428,7 @@ Partial Public Class clsQuickBooks
                 ResponseType = CType(Response.Type.GetValue(), ENResponseType)
                 ObjType = CType(Response.Detail.Type.GetValue, ENObjectType)
 
-                If ResponseType = ENResponseType.rtAccountQueryRs And ObjType = ENObjectType.otAccountRet Then
+                If ResponseType = ENResponseType.rtAccountQueryRs And ObjType = ENObjectType.otAccountRetList Then
 
                     accountRetList = Response.Detail
 

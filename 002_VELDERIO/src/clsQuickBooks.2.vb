@@ -62,7 +62,7 @@ Partial Public Class clsQuickBooks
                 Return bal
             End If
 
-            sCustomerNameForDraroLorCustomerID = GetDraroLorCompanyName(InvoiceRow("CompanyName").ToString().Trim)
+            sCustomerNameForDraroLorCustomerID = GetFileTracCompanyName(InvoiceRow("CompanyName").ToString().Trim)
 
             bCustomerMappingRequired = False
             ' Mapping is needed when the stored QBListID is blank, or when it no longer matches a
@@ -75,7 +75,7 @@ Partial Public Class clsQuickBooks
 
             If bCustomerMappingRequired = True Then
                 frm = New frmCustMapping
-                frm.DraroLorCustomerName = sCustomerNameForDraroLorCustomerID
+                frm.FileTracCustomerName = sCustomerNameForDraroLorCustomerID
                 frm.objQuickBooks = Me
                 frm.ShowDialog()
                 ' Skipping returns False, so the caller marks this invoice as failed and moves on.
@@ -103,7 +103,7 @@ Partial Public Class clsQuickBooks
                 ' sQBCustomerID stays empty and nothing is stored.
                 If Not sQBCustomerID Is Nothing AndAlso sQBCustomerID.Trim() <> "" Then
                     'Update this Customer ID in DraroLorlient Table for future use
-                    AddCustomerListToDraroLor(CStr(InvoiceRow("CompanyName")), sQBCustomerID.Trim())
+                    AddCustomerListToFileTrac(CStr(InvoiceRow("CompanyName")), sQBCustomerID.Trim())
                     'Update Customer QBListID in DraroLorlient table
                     UpdateQBCustListID(InvoiceRow, sQBCustomerID.Trim())
                 End If
@@ -196,7 +196,7 @@ Partial Public Class clsQuickBooks
 
                     'update Class Codes in DraroLorlient Table 
                     If Not sClassListID Is Nothing AndAlso sClassListID.Trim() <> "" Then
-                        AddQBClassListToDraroLor(sClassName, sClassListID)
+                        AddQBClassListToFileTrac(sClassName, sClassListID)
                         'Update Class ID in tblInvoice
                         UpdateQBClassListID(sClassName, sClassListID)
                     Else

@@ -189,7 +189,7 @@ Public Class frmMain
                         ErrorCount += 1
                     End If
 
-                    If objWS.SaveServiceQBData(General.CompanyID, objQuickBooks.GetVenderListDataSet(), General.UserName, General.Password) = False Then
+                    If objWS.SaveServiceQBData(General.CompanyID, objQuickBooks.GetVendorQBListID, General.UserName, General.Password) = False Then
                         General.WriteLog("Failed to update Vender List ID in FileTrac System, Source: Export.Click")
                         ErrorCount += 1
                     End If
@@ -930,7 +930,7 @@ LastLine:
 
             ' A DateFilter of None hides the whole criteria group. Otherwise the caption is
             ' replaced only when DateFilterName is non-empty.
-            If General.DateFilter = enumDateFilter.None Then
+            If General.DateFilter = DateFilters.None Then
                 gbInvoice.Visible = False
             Else
                 gbInvoice.Visible = True
