@@ -28,7 +28,9 @@ Public MustInherit Class Harness
         service = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(bin, "VELDERIOService.exe") & """ " & port & " """ & DataFile & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
         service.StandardOutput.ReadLine()
 
-        Global.VELDERIO.My.Settings.Reset()
+        For Each setting As Global.System.Configuration.SettingsProperty In Global.VELDERIO.My.Settings.Properties
+            Global.VELDERIO.My.Settings(setting.Name) = ComponentModel.TypeDescriptor.GetConverter(setting.PropertyType).ConvertFromInvariantString(CStr(setting.DefaultValue))
+        Next
         Global.VELDERIO.My.Settings("WebServiceURL") = "http://127.0.0.1:" & port & "/VELDERIOService.asmx"
         If Directory.Exists(General.LogFolder) Then Directory.Delete(General.LogFolder, True)
     End Sub
