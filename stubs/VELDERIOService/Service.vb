@@ -294,10 +294,11 @@ Public Class Service
 
     ''' <summary>
     ''' Adjuster bills that wait for export, dated within the range.
+    ''' Columns are spelled as the grid layout looks them up (Mono's DataGridView finds columns by exact name).
     ''' </summary>
     Public Function GetBills(ByVal CompanyID As String, ByVal dFromDate As Object, ByVal dToDate As Object, ByVal UserName As String, ByVal Password As String) As DataTable
         Dim sCompanyID As String = Company(CompanyID, UserName, Password)
-        Dim dt As DataTable = NewTable("Bills: LogID Int32, ReportID Int32, InvoiceDate DateTime, AdjID Int32, AdjLName, AdjFName, OurFileNo, insuredLName, ClaimNo, payoutFee Decimal, Memo, QBTxnID, QBListID", MappingType.Element)
+        Dim dt As DataTable = NewTable("Bills: logID Int32, ReportID Int32, InvoiceDate DateTime, adjid Int32, adjLName, adjFName, OurFileNo, insuredLName, ClaimNo, payoutFee Decimal, Memo, QBTxnID, QBListID", MappingType.Element)
         For Each row As DataRow In Rows("Bill", sCompanyID)
             If Not WaitsForExport(row) OrElse Not InRange(row, "InvoiceDate", ParseDate(dFromDate), ParseDate(dToDate)) Then Continue For
             Dim bill As DataRow = CopyRow(dt, row)
@@ -333,7 +334,7 @@ Public Class Service
     ''' </summary>
     Public Function GetPayoutBills(ByVal CompanyID As String, ByVal UserName As String, ByVal Password As String) As DataTable
         Dim sCompanyID As String = Company(CompanyID, UserName, Password)
-        Dim dt As DataTable = NewTable("PayoutBills: PayoutID Int32, UserID Int32, UserFName, UserLName, UserFullName, PaidDate DateTime, CheckNumber, PayoutAmount Decimal, QBTxnID, QBPayTxnID, QBListID", MappingType.Element)
+        Dim dt As DataTable = NewTable("PayoutBills: payoutID Int32, UserId Int32, UserFName, UserLName, UserFullName, PaidDate DateTime, CheckNumber, PayoutAmount Decimal, QBTxnID, QBPayTxnID, QBListID", MappingType.Element)
         For Each row As DataRow In Rows("Payout", sCompanyID)
             If Not WaitsForExport(row) Then Continue For
             Dim payout As DataRow = CopyRow(dt, row)
