@@ -32,11 +32,11 @@ Public Class frmCustomerList
             If objQuickBooks.OpenQuickBooks = True Then
                 Dim custs As clsQBCustomers = objQuickBooks.GetCustomers("", QBFC7Lib.ENMatchCriterion.mcContains)
                 If (custs Is Nothing = False AndAlso custs.Count > 0) Then
-                    If custs.Count > 1 Then
-                        ' The grid already shows one row when it opens, so adding Count - 1 rows
-                        ' gives one row per customer. For example, 5 customers add 4 rows, filling
-                        ' rows 0 to 4. With one customer nothing is added and row 0 is used.
-                        dgCustList.Rows.Add(custs.Count - 1)
+                    If custs.Count > 0 Then
+                        ' The grid's last row is its empty row for new entries, which keeps no
+                        ' value set in code, so one row is added per customer: 5 customers fill
+                        ' rows 0 to 4 and the empty row follows them.
+                        dgCustList.Rows.Add(custs.Count)
                     End If
                     Dim i As Integer
                     Dim oCust As clsQBCustomer

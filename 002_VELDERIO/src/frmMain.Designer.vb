@@ -205,7 +205,6 @@ Partial Class frmMain
         Me.btnQBCustList.Text = "&Customers"
         Me.ToolTip1.SetToolTip(Me.btnQBCustList, "QuickBooks - Customer List")
         Me.btnQBCustList.UseVisualStyleBackColor = True
-        Me.btnQBCustList.Visible = False
         '
         'btnRefresh
         '
