@@ -14,10 +14,11 @@ Public MustInherit Class Harness
 
     Protected Shared ReadOnly Root As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", ".."))
     Protected ReadOnly DataFile As String
+    Private ReadOnly work As String
     Private ReadOnly service As Process
 
     Protected Sub New()
-        Dim work As String = Path.Combine(Path.GetTempPath(), "velderio-" & Guid.NewGuid().ToString("N"))
+        work = Path.Combine(Path.GetTempPath(), "velderio-" & Guid.NewGuid().ToString("N"))
         Dim bin As String = Path.Combine(Root, "stubs", "VELDERIOService", "bin", "Debug", "net48")
         Directory.CreateDirectory(Path.Combine(work, "downloads"))
         DataFile = Path.Combine(work, "VELDERIOData.xml")
@@ -55,6 +56,7 @@ Public MustInherit Class Harness
     Public Sub Dispose() Implements IDisposable.Dispose
         service.Kill()
         service.WaitForExit()
+        Directory.Delete(work, True)
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
             f.Close()
         Next
