@@ -22,7 +22,7 @@ Public Class QBSessionManager
     ''' <summary>Opens the company file; "" opens QBCompany.xml beside this assembly. Sessions of one
     ''' process on the same file share one company, as they would share one QuickBooks.</summary>
     Public Sub BeginSession(qbFile As String, openMode As ENOpenMode)
-        Dim fullPath = Path.GetFullPath(If(String.IsNullOrEmpty(qbFile), Path.Combine(Path.GetDirectoryName(GetType(QBSessionManager).Assembly.Location), "QBCompany.xml"), qbFile))
+        Dim fullPath = Path.GetFullPath(If(String.IsNullOrEmpty(qbFile), Path.Combine(Path.GetDirectoryName(New Uri(GetType(QBSessionManager).Assembly.CodeBase).LocalPath), "QBCompany.xml"), qbFile))
         SyncLock Sessions
             If Not Sessions.ContainsKey(fullPath) Then
                 If Not File.Exists(fullPath) Then Throw New Exception("Could not open the QuickBooks company file """ & fullPath & """.")
