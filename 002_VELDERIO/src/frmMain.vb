@@ -1013,7 +1013,7 @@ LastLine:
             If Not dgInv Is Nothing Then
 
                 For RowCnt = 0 To dgInv.Rows.Count - 1
-                    ColorValue = dgInv.Item("InvoicePendingReview", RowCnt).Value
+                    ColorValue = dgInv.Item("chkPen", RowCnt).Value
                     ' Rows with InvoicePendingReview = 1 are greyed and tagged on their first
                     ' cell. Other rows are not restyled.
                     If ColorValue = 1 Then

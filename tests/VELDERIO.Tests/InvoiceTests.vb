@@ -1,4 +1,5 @@
 Imports System.Xml.Linq
+Imports System.Drawing
 
 Public Class InvoiceTests
     Inherits Harness
@@ -76,5 +77,74 @@ Public Class InvoiceTests
         Dim report As String = File.ReadAllText(General.ReportFileName)
         Assert.Contains("Invoice Number: " & vbTab & "HM-26-0871", report)
         Assert.Contains("Check No.: 88231", report)
+    End Sub
+
+    <Fact>
+    Public Sub InvoiceExportedBeforeIsModifiedWithItsEditSequenceAndItsChangedPaymentModified()
+        Dim qb As XDocument = XDocument.Load(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "QBCompany.xml"))
+        Dim harbor As XElement = <CustomerRef><ListID>80000001-1765000001</ListID><FullName>Harbor Mutual</FullName></CustomerRef>
+        qb.Root.Add(<Customer><ListID>80000001-1765000001</ListID><EditSequence>5</EditSequence><Name>Harbor Mutual</Name><FullName>Harbor Mutual</FullName><IsActive>true</IsActive></Customer>,
+                    <Invoice><TxnID>1A2B-1765000103</TxnID><EditSequence>6</EditSequence><%= harbor %><RefNumber>260950</RefNumber>
+                        <InvoiceLineRet><TxnLineID>9-1</TxnLineID><ItemRef><ListID>13-1700000000</ListID><FullName>Adjusting</FullName></ItemRef><Quantity>1</Quantity><Rate>500</Rate></InvoiceLineRet></Invoice>,
+                    <ReceivePayment><TxnID>1A2B-1765000501</TxnID><EditSequence>7</EditSequence><%= harbor %><TxnDate>2026-11-25</TxnDate><RefNumber>88120</RefNumber><TotalAmount>150</TotalAmount>
+                        <AppliedToTxnRet><TxnID>1A2B-1765000103</TxnID><PaymentAmount>150</PaymentAmount></AppliedToTxnRet></ReceivePayment>)
+        qb.Save(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "QBCompany.xml"))
+        Dim frm As frmMain = OpenInvoices("1")
+        Tick(frm, "HM-26-0950")
+        Ui.Answer(Of frmServiceItem)(Sub(f)
+                                         f.cmbQBAccount.SelectedIndex = 0
+                                         f.btnAdd.PerformClick()
+                                     End Sub)
+        Ui.Run(Sub() frm.btnExportToQB.PerformClick())
+
+        Assert.Equal({"Invoices exported successfully."}, Ui.Messages.ToArray)
+        Dim inv As XElement = QBCompany().Elements("Invoice").Single()
+        Assert.Equal("1A2B-1765000103", inv.Element("TxnID").Value)
+        Assert.NotEqual("6", inv.Element("EditSequence").Value)
+        Assert.Equal({"Field Adjusting", "Photos"}, inv.Elements("InvoiceLineRet").Select(Function(l) l.Element("ItemRef").Element("FullName").Value))
+        Dim pay As XElement = QBCompany().Elements("ReceivePayment").Single()
+        Assert.Equal({"1A2B-1765000501", "200"}, {pay.Element("TxnID").Value, pay.Element("TotalAmount").Value})
+        Assert.Equal("0", CStr(FileTrac("Invoice", "InvoiceID", "103").Attribute("Changed")))
+        Assert.Contains("Invoice: HM-26-0950 (260950) updated successfully", File.ReadAllText(General.LogFileName))
+    End Sub
+
+    <Fact>
+    Public Sub TypeBoxNarrowsTheListAndPendingReviewRowsAreGreyAndCannotBeTicked()
+        Dim frm As frmMain = OpenInvoices("1")
+        frm.dtpFrom.Value = #12/1/2026#
+        frm.dtpTo.Value = #12/15/2026#
+        frm.cmbLatestInvoices.SelectedItem = "50"
+        Ui.Run(Sub() frm.btnShowInvoices.PerformClick())
+        Assert.Equal(50, Global.VELDERIO.My.Settings.NoOfInvoices)
+        Dim byType As New List(Of String)
+        For i As Integer = 0 To 4
+            frm.cmbType.SelectedIndex = i
+            byType.Add(String.Join(",", Listed(frm).OrderBy(Function(s) s)))
+        Next
+        Assert.Equal({"AC-26-1001,AC-26-1002,HM-26-0812,HM-26-0871,HM-26-0950,SC-26-0822", "AC-26-1001,AC-26-1002,SC-26-0822",
+                      "HM-26-0871,HM-26-0950", "HM-26-0812", "AC-26-1002"}, byType)
+
+        frm.cmbType.SelectedIndex = 1
+        Dim pending As DataGridViewRow = frm.dgInv.Rows.Cast(Of DataGridViewRow).Single(Function(r) CStr(r.Cells("InvoiceNumber").Value) = "AC-26-1002")
+        Assert.Equal(Color.FromArgb(140, 140, 140), pending.DefaultCellStyle.BackColor)
+        frm.dgInv.CurrentCell = pending.Cells("Sel")
+        frm.dgInv.BeginEdit(False)
+        Assert.False(CBool(pending.Cells("Sel").Value))
+        frm.chkAll.Checked = True
+        Assert.Equal({False, True, True}, frm.dgInv.Rows.Cast(Of DataGridViewRow).Select(Function(r) CBool(r.Cells("Sel").Value)))
+    End Sub
+
+    <Fact>
+    Public Sub DateFilterSettingChoosesTheDateTheListIsFilteredOnAndCaptionsTheDateGroup()
+        Global.VELDERIO.My.Settings.DataFilterOn = DateFilters.InvoiceDate
+        Dim frm As frmMain = OpenInvoices("1")
+        Assert.Equal("Filter on Invoice Date", frm.gbInvoice.Text)
+        Assert.Equal({"AC-26-1001", "AC-26-1002"}, Listed(frm).OrderBy(Function(s) s))
+
+        Global.VELDERIO.My.Settings.DataFilterOn = DateFilters.None
+        Global.VELDERIO.My.Settings.AutoRefreshInvoiceList = True
+        frm = OpenInvoices("1")
+        Assert.False(frm.gbInvoice.Visible)
+        Assert.Equal(7, Listed(frm).Count)
     End Sub
 End Class
