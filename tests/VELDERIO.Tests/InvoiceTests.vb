@@ -147,4 +147,24 @@ Public Class InvoiceTests
         Assert.False(frm.gbInvoice.Visible)
         Assert.Equal(7, Listed(frm).Count)
     End Sub
+
+    <Fact>
+    Public Sub MarkAsExportedTakesTickedInvoicesOffTheListWithoutQuickBooksOnlyWhenConfirmed()
+        Global.VELDERIO.My.Settings.AutoRefreshInvoiceList = True
+        Dim frm As frmMain = OpenInvoices("1")
+        Tick(frm, "AC-26-1001", "HM-26-0950")
+        Ui.MessageAnswer = DialogResult.No
+        Ui.Run(Sub() frm.btnMarkAsExported.PerformClick())
+        Assert.Equal(4, Listed(frm).Count)
+        Assert.Null(FileTrac("Invoice", "InvoiceID", "101").Attribute("ExportedDate"))
+
+        Tick(frm, "AC-26-1001", "HM-26-0950")
+        Ui.Run(Sub() frm.btnMarkAsExported.PerformClick())
+        Assert.StartsWith("Selected invoices will be removed", Ui.Messages.Single())
+        Assert.Equal({"AC-26-1002", "HM-26-0871"}, Listed(frm).OrderBy(Function(s) s))
+        Assert.NotNull(FileTrac("Invoice", "InvoiceID", "101").Attribute("ExportedDate"))
+        Assert.Null(FileTrac("Invoice", "InvoiceID", "101").Attribute("QBTxnID"))
+        Assert.Equal({"1A2B-1765000103", "0"}, {CStr(FileTrac("Invoice", "InvoiceID", "103").Attribute("QBTxnID")), CStr(FileTrac("Invoice", "InvoiceID", "103").Attribute("Changed"))})
+        Assert.Empty(QBCompany().Elements("Invoice"))
+    End Sub
 End Class
