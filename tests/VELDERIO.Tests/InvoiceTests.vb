@@ -27,6 +27,17 @@ Public Class InvoiceTests
         Return XDocument.Load(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "QBCompany.xml")).Root
     End Function
 
+    ''' <summary>In a dialog's handler: clicks a button whose message box the dialog shows (once
+    ''' the handler has returned, so Ui answers it), then, once it is answered, the other.</summary>
+    Friend Shared Sub ClickAfterItsMessage(ByVal f As Form, ByVal first As Button, ByVal following As Button)
+        If f.Tag Is Nothing Then
+            f.Tag = Ui.Messages.Count
+            f.BeginInvoke(New Action(AddressOf first.PerformClick))
+        ElseIf Ui.Messages.Count > CInt(f.Tag) Then
+            following.PerformClick()
+        End If
+    End Sub
+
     Private Function FileTrac(ByVal table As String, ByVal key As String, ByVal value As String) As XElement
         Return XDocument.Load(DataFile).Root.Elements(table).Single(Function(e) CStr(e.Attribute(key)) = value)
     End Function
@@ -166,5 +177,34 @@ Public Class InvoiceTests
         Assert.Null(FileTrac("Invoice", "InvoiceID", "101").Attribute("QBTxnID"))
         Assert.Equal({"1A2B-1765000103", "0"}, {CStr(FileTrac("Invoice", "InvoiceID", "103").Attribute("QBTxnID")), CStr(FileTrac("Invoice", "InvoiceID", "103").Attribute("Changed"))})
         Assert.Empty(QBCompany().Elements("Invoice"))
+    End Sub
+
+    <Fact>
+    Public Sub NothingTickedIsRefusedAndSkippedMappingOrItemLeavesTheInvoiceUnexportedAndOffersTheLog()
+        Dim frm As frmMain = OpenInvoices("1")
+        Ui.Run(Sub() frm.btnExportToQB.PerformClick())
+        Assert.Equal({"Please, select invoice(s) to export"}, Ui.Messages.ToArray)
+
+        Tick(frm, "AC-26-1001", "HM-26-0871")
+        Ui.Answer(Of frmCustMapping)(Sub(f)
+                                         If f.txtFileTracCustName.Text = "Acme Insurance" Then
+                                             ClickAfterItsMessage(f, f.btnMap, f.btnCancel)
+                                         Else
+                                             f.btnAddNew.PerformClick()
+                                         End If
+                                     End Sub)
+        Ui.Answer(Of frmServiceItem)(Sub(f)
+                                         ClickAfterItsMessage(f, f.btnAdd, f.btnCancel)
+                                     End Sub)
+        Ui.Run(Sub() frm.btnExportToQB.PerformClick())
+
+        Assert.Equal({"Please, select QuickBooks customer", "Please, select QuickBooks income account"}, Ui.Messages.Take(2))
+        Assert.StartsWith("There were some errors", Ui.Messages(2))
+        Dim log As String = Application.OpenForms.OfType(Of frmLogViewer).Single().txtLog.Text
+        Assert.Contains("User has cancelled to add customer 'Acme Insurance'", log)
+        Assert.Contains("User has cancelled to add service 'Adjusting Fee'", log)
+        Assert.Empty(QBCompany().Elements("Invoice"))
+        Assert.Null(FileTrac("Invoice", "InvoiceID", "101").Attribute("ExportedDate"))
+        Assert.Equal("1", CStr(FileTrac("Invoice", "InvoiceID", "104").Attribute("Changed")))
     End Sub
 End Class
