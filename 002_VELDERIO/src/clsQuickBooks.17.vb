@@ -492,7 +492,7 @@ Partial Public Class clsQuickBooks
                 objClass.ShowDialog()
                 If objClass.IsCancelClicked = True Then
                     RaiseEvent Errors("User has cancelled to add class code '" & sClassCode & "'", "AddInvoice")
-                    Return False
+                    Return ""
                 Else
                     ' If user has not added class code in Quick Books. Select already mapped Class code
                     If objClass.IsClassListMapped = True Then
@@ -502,7 +502,7 @@ Partial Public Class clsQuickBooks
                             sClassListID = msClassListID
                         Else
                             If AddClass(sClassCode) = False Then
-                                Return False
+                                Return ""
                             End If
                             sClassListID = msClassListID
                         End If

@@ -207,4 +207,35 @@ Public Class InvoiceTests
         Assert.Null(FileTrac("Invoice", "InvoiceID", "101").Attribute("ExportedDate"))
         Assert.Equal("1", CStr(FileTrac("Invoice", "InvoiceID", "104").Attribute("Changed")))
     End Sub
+
+    <Fact>
+    Public Sub ClassCodeMappingCancelledSkipsTheInvoiceAndMappedIsUsedAndSentBack()
+        Global.VELDERIO.My.Settings.UseFileCodeAsClassCodeNew = 2
+        Global.VELDERIO.My.Settings.DataFilterOn = DateFilters.InvoiceDate
+        Dim frm As frmMain = OpenInvoices("1")
+        frm.dtpFrom.Value = #1/1/2026#
+        Ui.Run(Sub() frm.btnShowInvoices.PerformClick())
+        Tick(frm, "SC-26-0822", "SC-26-0310")
+        Dim asked As Integer = 0
+        Ui.Answer(Of frmCustMapping)(Sub(f) f.btnAddNew.PerformClick())
+        Ui.Answer(Of frmServiceItem)(Sub(f)
+                                         f.cmbQBAccount.SelectedIndex = 0
+                                         f.btnAdd.PerformClick()
+                                     End Sub)
+        Ui.Answer(Of frmClassMapping)(Sub(f)
+                                          asked += 1
+                                          If asked = 1 Then
+                                              f.btnCancel.PerformClick()
+                                          Else
+                                              f.cmbQBCustName.SelectedIndex = f.cmbQBCustName.FindStringExact("CD")
+                                              f.btnMap.PerformClick()
+                                          End If
+                                      End Sub)
+        Ui.Run(Sub() frm.btnExportToQB.PerformClick())
+
+        Assert.Equal(2, asked)
+        Assert.Equal("1B-1700000000", QBCompany().Elements("Invoice").Single().Element("ClassRef").Element("ListID").Value)
+        Assert.Equal("1B-1700000000", CStr(FileTrac("ClassCode", "ClassCode", "SC").Attribute("QBListID")))
+        Assert.Contains("User has cancelled to add class code 'SC'", File.ReadAllText(General.LogFileName))
+    End Sub
 End Class
