@@ -27,6 +27,13 @@ Public Class InvoiceTests
         Return XDocument.Load(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "QBCompany.xml")).Root
     End Function
 
+    ''' <summary>Puts what an earlier run left in QuickBooks into the company file.</summary>
+    Friend Shared Sub AddToQBCompany(ByVal ParamArray objects() As XElement)
+        Dim qb As XElement = QBCompany()
+        qb.Add(objects)
+        qb.Save(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "QBCompany.xml"))
+    End Sub
+
     ''' <summary>In a dialog's handler: clicks a button whose message box the dialog shows (once
     ''' the handler has returned, so Ui answers it), then, once it is answered, the other.</summary>
     Friend Shared Sub ClickAfterItsMessage(ByVal f As Form, ByVal first As Button, ByVal following As Button)
@@ -45,6 +52,7 @@ Public Class InvoiceTests
     <Fact>
     Public Sub ExportAddsInvoicesAndPaymentsMapsCustomersAndItemsAndReportsBack()
         Global.VELDERIO.My.Settings.AutoRefreshInvoiceList = True
+        AddToQBCompany(<SalesRep><ListID>30-1700000000</ListID><EditSequence>1</EditSequence><Initial>JC</Initial><IsActive>true</IsActive></SalesRep>)
         Dim frm As frmMain = OpenInvoices("1")
         Tick(frm, "AC-26-1001", "HM-26-0871")
         Dim items As New List(Of String)
@@ -71,6 +79,8 @@ Public Class InvoiceTests
         Dim harbor As XElement = qb.Elements("Invoice").Single(Function(i) i.Element("RefNumber").Value = "260871")
         Dim harborCust As XElement = qb.Elements("Customer").Single(Function(c) c.Element("Name").Value = "Harbor Mutual")
         Assert.Equal("E-1700000000", acme.Element("CustomerRef").Element("ListID").Value)
+        Assert.Equal("30-1700000000", acme.Element("SalesRepRef").Element("ListID").Value)
+        Assert.Null(harbor.Element("SalesRepRef"))
         Assert.Equal(harborCust.Element("ListID").Value, harbor.Element("CustomerRef").Element("ListID").Value)
         Assert.Equal({"Adjusting Fee", "Mileage"}, acme.Elements("InvoiceLineRet").Select(Function(l) l.Element("ItemRef").Element("FullName").Value))
         Dim pays As List(Of XElement) = qb.Elements("ReceivePayment").ToList()
@@ -92,14 +102,12 @@ Public Class InvoiceTests
 
     <Fact>
     Public Sub InvoiceExportedBeforeIsModifiedWithItsEditSequenceAndItsChangedPaymentModified()
-        Dim qb As XDocument = XDocument.Load(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "QBCompany.xml"))
         Dim harbor As XElement = <CustomerRef><ListID>80000001-1765000001</ListID><FullName>Harbor Mutual</FullName></CustomerRef>
-        qb.Root.Add(<Customer><ListID>80000001-1765000001</ListID><EditSequence>5</EditSequence><Name>Harbor Mutual</Name><FullName>Harbor Mutual</FullName><IsActive>true</IsActive></Customer>,
+        AddToQBCompany(<Customer><ListID>80000001-1765000001</ListID><EditSequence>5</EditSequence><Name>Harbor Mutual</Name><FullName>Harbor Mutual</FullName><IsActive>true</IsActive></Customer>,
                     <Invoice><TxnID>1A2B-1765000103</TxnID><EditSequence>6</EditSequence><%= harbor %><RefNumber>260950</RefNumber>
                         <InvoiceLineRet><TxnLineID>9-1</TxnLineID><ItemRef><ListID>13-1700000000</ListID><FullName>Adjusting</FullName></ItemRef><Quantity>1</Quantity><Rate>500</Rate></InvoiceLineRet></Invoice>,
                     <ReceivePayment><TxnID>1A2B-1765000501</TxnID><EditSequence>7</EditSequence><%= harbor %><TxnDate>2026-11-25</TxnDate><RefNumber>88120</RefNumber><TotalAmount>150</TotalAmount>
                         <AppliedToTxnRet><TxnID>1A2B-1765000103</TxnID><PaymentAmount>150</PaymentAmount></AppliedToTxnRet></ReceivePayment>)
-        qb.Save(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "QBCompany.xml"))
         Dim frm As frmMain = OpenInvoices("1")
         Tick(frm, "HM-26-0950")
         Ui.Answer(Of frmServiceItem)(Sub(f)
