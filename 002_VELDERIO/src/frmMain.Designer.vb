@@ -205,6 +205,7 @@ Partial Class frmMain
         Me.btnQBCustList.Text = "&Customers"
         Me.ToolTip1.SetToolTip(Me.btnQBCustList, "QuickBooks - Customer List")
         Me.btnQBCustList.UseVisualStyleBackColor = True
+        Me.btnQBCustList.Visible = False
         '
         'btnRefresh
         '

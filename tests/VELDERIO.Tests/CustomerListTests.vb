@@ -10,7 +10,11 @@ Public Class CustomerListTests
     ''' </summary>
     Private Shared Function OpenCustomerList(ByVal ParamArray pSteps() As Action(Of frmCustomerList)) As List(Of String)
         Dim rows As New List(Of String)
-        Dialogs.Steps(Of frmMain)(Sub(f) f.btnQBCustList.PerformClick(), Sub(f) f.Close())
+        ' The invoice screen's designer keeps its Customers button hidden (under Export and Refresh).
+        Dialogs.Steps(Of frmMain)(Sub(f)
+                                      f.btnQBCustList.Visible = True
+                                      f.btnQBCustList.PerformClick()
+                                  End Sub, Sub(f) f.Close())
         Dialogs.Steps(Of frmCustomerList)(pSteps.Concat({Sub(f As frmCustomerList)
                                                              rows.AddRange(From r As DataGridViewRow In f.dgCustList.Rows Select CStr(r.Cells(0).Value & "=" & r.Cells(1).Value))
                                                              f.Close()
