@@ -52,9 +52,8 @@ Public Class ExportReportTests
 End Class
 
 ''' <summary>
-''' Answers the program's windows in steps, so that the dialogs a step opens are answered too: each
-''' time the window comes back on top, its next step is posted to run from its own message loop.
-''' A step that throws is recorded in Ui.Messages and closes its window.
+''' Answers the program's windows in steps: each time the window comes back on top, its next step
+''' runs; and Mono's file dialogs, as their user would.
 ''' </summary>
 Friend Module Dialogs
     Public Sub Steps(Of T As Form)(ByVal ParamArray pSteps() As Action(Of T))
@@ -84,24 +83,10 @@ Friend Module Dialogs
 
     Private Sub Steps(ByVal pType As Type, ByVal ParamArray pSteps() As Action(Of Form))
         Dim n As Integer = 0
-        Dim busy As Boolean = False
         Dim handler As Action(Of Form) = Sub(f)
-                                             If busy OrElse n = pSteps.Length Then Return
-                                             busy = True
+                                             If n = pSteps.Length Then Return
                                              n += 1
-                                             Dim s As Action(Of Form) = pSteps(n - 1)
-                                             f.BeginInvoke(New Action(Sub()
-                                                                          Try
-                                                                              s(f)
-                                                                          Catch ex As Exception
-                                                                              ' Recorded where the test looks, and the window closed, so that a
-                                                                              ' failing step fails the test instead of hanging it.
-                                                                              Ui.Messages.Add(ex.ToString())
-                                                                              f.Close()
-                                                                          Finally
-                                                                              busy = False
-                                                                          End Try
-                                                                      End Sub))
+                                             pSteps(n - 1)(f)
                                          End Sub
         Dim typed As Object = GetType(Dialogs).GetMethod("Typed", BindingFlags.NonPublic Or BindingFlags.Static).MakeGenericMethod(pType).Invoke(Nothing, {handler})
         GetType(Ui).GetMethod("Answer").MakeGenericMethod(pType).Invoke(Nothing, {typed})

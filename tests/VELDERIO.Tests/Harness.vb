@@ -66,7 +66,7 @@ End Class
 ''' <summary>
 ''' Answers the program's modal windows as its user would while an action runs: a timer on the
 ''' test's thread ticks inside every modal loop, records each message box's text and answers it,
-''' and hands any other dialog to the handler given for its type.
+''' and hands any other dialog, each time it is on top, to the handler given for its type.
 ''' </summary>
 Public Module Ui
     Public ReadOnly Messages As New List(Of String)
@@ -96,18 +96,27 @@ Public Module Ui
     Private Sub Tick(ByVal sender As Object, ByVal e As EventArgs)
         Dim top As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Modal AndAlso f.Visible)
         If top Is Nothing OrElse handling.Contains(top) Then Return
-        handling.Add(top)
-        Try
-            If top.GetType().Name = "MessageBoxForm" Then
-                Messages.Add(CStr(top.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(top)))
-                Dim buttons As MessageBoxButtons = CType(top.GetType().GetField("msgbox_buttons", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(top), MessageBoxButtons)
-                top.DialogResult = If(buttons = MessageBoxButtons.YesNo, MessageAnswer, DialogResult.OK)
-                top.Close()
-            ElseIf handlers.ContainsKey(top.GetType()) Then
-                handlers(top.GetType())(top)
-            End If
-        Finally
-            handling.Remove(top)
-        End Try
+        If top.GetType().Name = "MessageBoxForm" Then
+            Messages.Add(CStr(top.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(top)))
+            Dim buttons As MessageBoxButtons = CType(top.GetType().GetField("msgbox_buttons", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(top), MessageBoxButtons)
+            top.DialogResult = If(buttons = MessageBoxButtons.YesNo, MessageAnswer, DialogResult.OK)
+            top.Close()
+        ElseIf handlers.ContainsKey(top.GetType()) Then
+            ' Posted to the window's own message loop, because the timer does not tick while this
+            ' tick runs: so the windows that the handler opens are answered too. A handler that
+            ' throws is recorded where the test looks and closes its window, instead of hanging.
+            Dim handler As Action(Of Form) = handlers(top.GetType())
+            handling.Add(top)
+            top.BeginInvoke(New Action(Sub()
+                                           Try
+                                               handler(top)
+                                           Catch ex As Exception
+                                               Messages.Add(ex.ToString())
+                                               top.Close()
+                                           Finally
+                                               handling.Remove(top)
+                                           End Try
+                                       End Sub))
+        End If
     End Sub
 End Module

@@ -34,12 +34,12 @@ Public Class InvoiceTests
         qb.Save(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "QBCompany.xml"))
     End Sub
 
-    ''' <summary>In a dialog's handler: clicks a button whose message box the dialog shows (once
-    ''' the handler has returned, so Ui answers it), then, once it is answered, the other.</summary>
+    ''' <summary>In a dialog's handler: clicks a button whose message box the dialog shows, then,
+    ''' once it is answered, the other.</summary>
     Friend Shared Sub ClickAfterItsMessage(ByVal f As Form, ByVal first As Button, ByVal following As Button)
         If f.Tag Is Nothing Then
             f.Tag = Ui.Messages.Count
-            f.BeginInvoke(New Action(AddressOf first.PerformClick))
+            first.PerformClick()
         ElseIf Ui.Messages.Count > CInt(f.Tag) Then
             following.PerformClick()
         End If
