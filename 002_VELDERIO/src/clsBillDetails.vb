@@ -6,7 +6,7 @@ Public Class clsBillDetails
 
     Public InvoiceDate As DateTime
     Public AccountRef As String
-    Public payoutFee As Long                ' payout fee amount
+    Public payoutFee As Double              ' payout fee amount
     Public AdjID As Integer                 ' Adjuster ID
     Public AdjFName As String               ' Adjuster First Name
     Public AdjLName As String               ' Adjuster Last  Name

@@ -447,7 +447,7 @@ Public Class frmQBExport
                         objBill.OurFileNo = dgInv.Rows(iRowIdx).Cells("OurFileNo").Value.ToString()
                         objBill.insuredLName = dgInv.Rows(iRowIdx).Cells("insuredLName").Value.ToString()
                         objBill.ClaimNo = dgInv.Rows(iRowIdx).Cells("ClaimNo").Value.ToString()
-                        objBill.payoutFee = CLng(dgInv.Rows(iRowIdx).Cells("payoutFee").Value.ToString())
+                        objBill.payoutFee = CDbl(dgInv.Rows(iRowIdx).Cells("payoutFee").Value.ToString())
                         objBill.Memo = dgInv.Rows(iRowIdx).Cells("Memo").Value.ToString()
 
                         ' ToString turns a DBNull ID into an empty string. The null test below

@@ -78,6 +78,7 @@ Public Class BillTests
         Assert.Equal(vendorID, Ref(bill, "VendorRef"))
         Assert.Equal("7-1700000000", Ref(bill, "AccountRef"))
         Assert.Equal("2026-12-12", CStr(bill.Element("TxnDate")))
+        Assert.Equal("180.5", CStr(bill.Descendants("Amount").Single()))
         Assert.Equal(CStr(bill.Element("TxnID")), CStr(FT(DataFile, "Bill", "LogID", "402").Attribute("QBTxnID")))
         Assert.Equal(vendorID, CStr(FT(DataFile, "Adjuster", "AdjID", "12").Attribute("VendorQBListID")))
         Assert.Equal({401, 404}, Listed(frm.dgInv, "LogID"))
