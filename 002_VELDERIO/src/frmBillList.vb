@@ -361,6 +361,11 @@ Public Class frmBillList
         ElseIf My.Settings.LastBillListOption.ToLower() = "unpaid" Then
             rbUnpaid.Checked = True
         End If
+        ' CheckedChanged does not fire for a button that was already checked, so the new table
+        ' gets the checked option's filter here.
+        If rbBoth.Checked Then rbBoth_CheckedChanged(rbBoth, EventArgs.Empty)
+        If rbPaid.Checked Then rbPaid_CheckedChanged(rbPaid, EventArgs.Empty)
+        If rbUnpaid.Checked Then rbUnpaid_CheckedChanged(rbUnpaid, EventArgs.Empty)
         Try
             ' Unticking chkAll raises CheckedChanged and clears Sel on every visible row. When it
             ' is already unticked, nothing changes.

@@ -50,15 +50,17 @@ Public Class PayoutBillTests
         Dim frm As frmBillList = Open()
         Assert.Equal({601, 602, 603, 605}, Listed(frm.dgInv, "PayoutID"))
         Assert.False(frm.dgInv.Columns("payoutID").Visible)
-        frm.rbPaid.Checked = True
-        Assert.Equal({601, 603, 605}, Listed(frm.dgInv, "PayoutID"))
         frm.rbUnpaid.Checked = True
         Assert.Equal({602}, Listed(frm.dgInv, "PayoutID"))
+        frm.rbPaid.Checked = True
+        Assert.Equal({601, 603, 605}, Listed(frm.dgInv, "PayoutID"))
         frm.Close()
 
         frm = Open()
-        Assert.True(frm.rbUnpaid.Checked)
-        Assert.Equal({602}, Listed(frm.dgInv, "PayoutID"))
+        Assert.True(frm.rbPaid.Checked)
+        Assert.Equal({601, 603, 605}, Listed(frm.dgInv, "PayoutID"))
+        Ui.Run(Sub() frm.btnRefresh.PerformClick())
+        Assert.Equal({601, 603, 605}, Listed(frm.dgInv, "PayoutID"))
     End Sub
 
     <Fact>
