@@ -653,7 +653,7 @@ Public Class frmMain
             dgInv.Columns("ClaimFileID").DisplayIndex = 5
             dgInv.Columns("InvoiceBal").DisplayIndex = 6
             dgInv.Columns("InvoiceTotal").DisplayIndex = 7
-            dgInv.Columns("dcPendingReview").DisplayIndex = 8
+            dgInv.Columns("chkPen").DisplayIndex = 8
             dgInv.Columns("InvoiceDueDate").DisplayIndex = 9
             dgInv.Columns("Adjuster").DisplayIndex = 10
             dgInv.Columns("InvoiceDate").DisplayIndex = 11
