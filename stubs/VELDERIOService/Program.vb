@@ -48,6 +48,9 @@ Module Program
         ' One request at a time, so the data set needs no locking.
         Do
             Dim context As HttpListenerContext = listener.GetContext()
+            ' Each connection closes after its answer, so the client never reuses one that the
+            ' listener is about to drop as idle.
+            context.Response.KeepAlive = False
             Try
                 If context.Request.HttpMethod = "GET" Then
                     ServeDownload(context)
