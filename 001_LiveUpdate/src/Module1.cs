@@ -68,7 +68,7 @@ namespace LiveUpdate
             }
             catch (Exception ex)
             {
-                return functionReturnValue;
+                throw;
             }
             finally
             {

@@ -41,9 +41,9 @@ Friend Class clsCryptography
         Dim CryptoStream As New CryptoStream(MemStream, Transformer, CryptoStreamMode.Read)
 
         Dim DecData(EncData.Length) As Byte
-        CryptoStream.Read(DecData, 0, DecData.Length)
+        Dim DecLength As Integer = CryptoStream.Read(DecData, 0, DecData.Length)
 
-        Decrypt = System.Text.Encoding.ASCII.GetString(DecData)
+        Decrypt = System.Text.Encoding.ASCII.GetString(DecData, 0, DecLength)
 
     End Function
 

@@ -74,7 +74,7 @@ Partial Public Class clsQuickBooks
 							QBCustomerID = msCustTxnID
 						Else
 							'nothing is matching, add the customer
-							If Not AddCustomer(strCompanyName, CStr(InvoiceRow("CompanyAddr1")), CStr(InvoiceRow("CompanyAddr2")), CStr(InvoiceRow("CompanyCity")), CStr(InvoiceRow("CompanyState")), CStr(InvoiceRow("CompanyZIP"))) Then
+							If Not AddCustomer(strCompanyName, InvoiceRow("CompanyAddr1").ToString(), InvoiceRow("CompanyAddr2").ToString(), InvoiceRow("CompanyCity").ToString(), InvoiceRow("CompanyState").ToString(), InvoiceRow("CompanyZIP").ToString()) Then
 								Return False
 							Else
 								'as we are catching txnId and name...  so we don't need to fire the query again...
@@ -98,7 +98,7 @@ Partial Public Class clsQuickBooks
 				If Not InvoiceRow.IsNull("InvoiceNumber") Then
 					'Check for this job, if not found, add it...
 					If Not IsJobFound(CStr(InvoiceRow("InvoiceNumber")), strCompanyName, QBCustomerID.Trim()) Then
-						If Not AddJob(CStr(InvoiceRow("InvoiceNumber")), QBCustomerID, strCompanyName, CStr(InvoiceRow("CompanyAddr1")), CStr(InvoiceRow("CompanyAddr2")), CStr(InvoiceRow("CompanyCity")), CStr(InvoiceRow("CompanyState")), CStr(InvoiceRow("CompanyZIP"))) Then
+						If Not AddJob(CStr(InvoiceRow("InvoiceNumber")), QBCustomerID, strCompanyName, InvoiceRow("CompanyAddr1").ToString(), InvoiceRow("CompanyAddr2").ToString(), InvoiceRow("CompanyCity").ToString(), InvoiceRow("CompanyState").ToString(), InvoiceRow("CompanyZIP").ToString()) Then
 							Return False
 						Else
 							'Set sJobListID
@@ -163,8 +163,9 @@ Partial Public Class clsQuickBooks
 
 				End If
 			Catch ex As Exception
-				' Class errors do not stop the export.
+				' Class errors stop the export only in mode 2.
 				MessageBox.Show("While exporting invoice: " & InvoiceRow("InvoiceNumber") & "..." & General.NewLineWithTab() & ex.Message, "AddInvoice")
+				If My.Settings.UseFileCodeAsClassCodeNew = 2 Then Return False
 			End Try
 
 			' First pass over the lines checks every item name and creates missing items before
@@ -198,7 +199,7 @@ Partial Public Class clsQuickBooks
 				' item.
 				sServiceName = sServiceName.Replace(":", String.Empty)
 				If Not IsServiceItemFound(sServiceName) Then
-					If Not AddServiceItem(sServiceName, CStr(InvoiceDetailRow("invLineDescription"))) Then
+					If Not AddServiceItem(sServiceName, InvoiceDetailRow("invLineDescription").ToString()) Then
 						Return False
 					End If
 				End If

@@ -81,7 +81,7 @@ Partial Public Class clsQuickBooks
                     If IsCustomerFound(sFileTracCustomerName) Then
                         QBCustomerID = msCustTxnID
                     Else
-                        If Not AddCustomer(sFileTracCustomerName, CStr(InvoiceRow("CompanyAddr1")), CStr(InvoiceRow("CompanyAddr2")), CStr(InvoiceRow("CompanyCity")), CStr(InvoiceRow("CompanyState")), CStr(InvoiceRow("CompanyZIP"))) Then Return retVal
+                        If Not AddCustomer(sFileTracCustomerName, InvoiceRow("CompanyAddr1").ToString(), InvoiceRow("CompanyAddr2").ToString(), InvoiceRow("CompanyCity").ToString(), InvoiceRow("CompanyState").ToString(), InvoiceRow("CompanyZIP").ToString()) Then Return retVal
                         QBCustomerID = msCustTxnID
                     End If
                 End If
@@ -100,8 +100,8 @@ Partial Public Class clsQuickBooks
             ' invoice.
             If My.Settings.UseCustomerJob AndAlso Not InvoiceRow.IsNull("InvoiceNumber") Then
                 If Not IsJobFound(InvoiceRow("InvoiceNumber"), sFileTracCustomerName, QBCustomerID.Trim) Then
-                    If AddJob(InvoiceRow("InvoiceNumber"), QBCustomerID, sFileTracCustomerName, InvoiceRow("CompanyAddr1"), InvoiceRow("CompanyAddr2"), _
-                              InvoiceRow("CompanyCity"), InvoiceRow("CompanyState"), InvoiceRow("CompanyZIP")) Then
+                    If AddJob(InvoiceRow("InvoiceNumber"), QBCustomerID, sFileTracCustomerName, InvoiceRow("CompanyAddr1").ToString(), InvoiceRow("CompanyAddr2").ToString(), _
+                              InvoiceRow("CompanyCity").ToString(), InvoiceRow("CompanyState").ToString(), InvoiceRow("CompanyZIP").ToString()) Then
                         JobID = msJobListID
 
                     Else
@@ -178,8 +178,10 @@ Partial Public Class clsQuickBooks
 
                 End If
             Catch ex As Exception
-                ' Class errors are shown to the user but do not stop the export.
+                ' Class errors are shown to the user. They stop the export only in mode 2, which
+                ' needs the class ListID.
                 MessageBox.Show("While exporting invoice: " & InvoiceRow("InvoiceNumber") & "..." & General.NewLineWithTab() & ex.Message, "UpdateInvoice")
+                If My.Settings.UseFileCodeAsClassCodeNew = 2 Then Return retVal
             End Try
 
             ' This first pass makes sure every service item exists before any request is built. A
@@ -211,7 +213,7 @@ Partial Public Class clsQuickBooks
                 ' match.
                 sFTServiceItemName = sFTServiceItemName.Replace(":", String.Empty)
                 If Not IsServiceItemFound(sFTServiceItemName) Then
-                    If Not AddServiceItem(sFTServiceItemName, CStr(dtRowL("invLineDescription"))) Then
+                    If Not AddServiceItem(sFTServiceItemName, dtRowL("invLineDescription").ToString()) Then
                         Return retVal
                     End If
                 End If
@@ -468,7 +470,7 @@ Partial Public Class clsQuickBooks
         Dim AppliedToTxn As QBFC7Lib.IAppliedToTxnAdd
         Dim dtRowL As DataRow
         Dim i As Integer
-        Dim retVal As Boolean = False
+        Dim retVal As Boolean = True
         Dim ReceivePaymentAdd As QBFC7Lib.IReceivePaymentAdd
         Dim ReceivePaymentRet As QBFC7Lib.IReceivePaymentRet
         Dim PaymentTxnID As String = Nothing

@@ -372,6 +372,7 @@ Partial Public Class clsQuickBooks
             End If
         Catch e As Exception
             objCustomers = Nothing
+            RaiseEvent Errors("While getting class code list..." + General.NewLineWithTab + e.Message, "GetClasscodes")
         End Try
         Return objCustomers
     End Function
@@ -443,6 +444,7 @@ Partial Public Class clsQuickBooks
                 For i As Integer = 0 To CustRet.Count - 1
                     'Job is unique by name only to the Customer
                     If CustRet.GetAt(i).Name.GetValue.ToUpper.Trim = JobName.ToUpper.Trim AndAlso _
+                       CustRet.GetAt(i).ParentRef IsNot Nothing AndAlso _
                        CustRet.GetAt(i).ParentRef.ListID.GetValue.ToUpper.Trim = ParentCustListID.ToUpper.Trim Then
 
                         msJobListID = CustRet.GetAt(i).ListID.GetValue

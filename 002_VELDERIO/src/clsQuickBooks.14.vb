@@ -264,7 +264,7 @@ Partial Public Class clsQuickBooks
             MsgRq.Attributes.OnError = ENRqOnError.roeContinue
             ItemServiceAdd = MsgRq.AppendItemServiceAddRq()
             ItemServiceAdd.Name.SetValue(Name)
-            ItemServiceAdd.ORSalesPurchase.SalesOrPurchase.Desc.SetEmpty()
+            ItemServiceAdd.ORSalesPurchase.SalesOrPurchase.Desc.SetValue(Description)
             ItemServiceAdd.IsActive.SetValue(True)
             ItemServiceAdd.ORSalesPurchase.SalesOrPurchase.AccountRef.ListID.SetValue(AccountID)
 
@@ -324,7 +324,7 @@ Partial Public Class clsQuickBooks
                 Response = ResponseList.GetAt(ResponseList.Count() - 1)
 
                 If Not Response Is Nothing Then
-                    If Not Response.StatusCode = "0" Then
+                    If Not Response.StatusCode = "0" AndAlso Not Response.StatusCode = "1" Then
                         MessageBox.Show("FillServiceItemListAccountList unexpexcted Error - " & vbCrLf & Response.StatusMessage, "QuickBooks")
                         RaiseEvent Errors(Response.StatusMessage, "FillServiceItemListAccountList")
                         Exit Sub
@@ -415,7 +415,7 @@ Partial Public Class clsQuickBooks
                 Response = ResponseList.GetAt(ResponseList.Count() - 1)
 
                 If Not Response Is Nothing Then
-                    If Not Response.StatusCode = "0" Then
+                    If Not Response.StatusCode = "0" AndAlso Not Response.StatusCode = "1" Then
                         MessageBox.Show("FillIncomeAccountList unexpexcted Error - " & vbCrLf & Response.StatusMessage, "QuickBooks")
                         RaiseEvent Errors(Response.StatusMessage, "FillIncomeAccountList")
                         Exit Sub
@@ -640,7 +640,7 @@ Partial Public Class clsQuickBooks
                 End If
             End If
         Catch ex As Exception
-            RaiseEvent Errors("Error while getting the Vendor List " & General.NewLineWithTab() & Response.StatusMessage, "FillVendorList")
+            RaiseEvent Errors("Error while getting the Vendor List " & General.NewLineWithTab() & ex.Message, "FillVendorList")
         End Try
     End Sub
 
@@ -684,7 +684,7 @@ Partial Public Class clsQuickBooks
             End If
         Catch ex As Exception
             ' The Errors event reports this method under the name FillAccountList.
-            RaiseEvent Errors("Error while getting the Account List " & General.NewLineWithTab() & Response.StatusMessage, "FillAccountList")
+            RaiseEvent Errors("Error while getting the Account List " & General.NewLineWithTab() & ex.Message, "FillAccountList")
         End Try
     End Sub
 

@@ -68,7 +68,7 @@ Partial Public Class clsQuickBooks
 
         Catch ex As Exception
             bResponse = False
-            RaiseEvent Errors("While exporting Check '" & Chequeno & "'..." & NewLineWithTab() & Response.StatusMessage, "AddCheck")
+            RaiseEvent Errors("While exporting Check '" & Chequeno & "'..." & NewLineWithTab() & ex.Message, "AddCheck")
         End Try
 
         ' Nothing is returned whenever the check was not added, and callers test for Nothing.
@@ -212,7 +212,7 @@ Partial Public Class clsQuickBooks
 
         Catch ex As Exception
             bRrsponse = False
-            RaiseEvent Errors("While Adding Vendor '" & vendorname & "'..." & NewLineWithTab() & Response.StatusMessage, "AddVendor")
+            RaiseEvent Errors("While Adding Vendor '" & vendorname & "'..." & NewLineWithTab() & ex.Message, "AddVendor")
 
         End Try
         Return ListId
@@ -269,6 +269,8 @@ Partial Public Class clsQuickBooks
                 ' under the claims-system name given to the dialog.
                 If (ofrmVen.IsVendorAdded) Then
                     strQBVendorListID = AddVendor(ofrmVen.FTracVendorName)
+                    ' AddVendor returns Nothing on any failure, and the check is then not sent.
+                    If strQBVendorListID Is Nothing Then Exit Sub
                     dr_transaction = ds_transaction.Tables(2).NewRow
                     dr_transaction(0) = ChequeRow("VenderID")
                     dr_transaction(1) = strQBVendorListID
@@ -294,10 +296,10 @@ Partial Public Class clsQuickBooks
                 strQBVendorListID = ChequeRow("VenderQBListID")
             End If
             ' A stored TxnID means the cheque was exported before. The old QuickBooks check is
-            ' deleted first and the add below creates it again. The add runs whatever
-            ' DeleteCheque returns.
+            ' deleted first and the add below creates it again. A failed delete stops here, so
+            ' the cheque never ends up twice in QuickBooks.
             If Not ChequeRow("CheckQBTxnID") Is DBNull.Value And Not ChequeRow("CheckQBTxnID").ToString = "" Then
-                DeleteCheque(ChequeRow("CheckNum"), ChequeRow("CheckQBTxnID").ToString)
+                If Not DeleteCheque(ChequeRow("CheckNum"), ChequeRow("CheckQBTxnID").ToString) Then Exit Sub
             End If
 
             retTxnID = AddCheck(strExpenseAcctId, strQBVendorListID, ChequeRow("CheckNum"), CDate(ChequeRow("CheckDate")), ChequeRow("CheckAmount"))
@@ -311,7 +313,7 @@ Partial Public Class clsQuickBooks
                 ds_transaction.Tables(0).AcceptChanges()
             End If
         Catch ex As Exception
-            RaiseEvent Errors("While Adding Check Detail " & NewLineWithTab() & Response.StatusMessage, "AddCheckDetail")
+            RaiseEvent Errors("While Adding Check Detail " & NewLineWithTab() & ex.Message, "AddCheckDetail")
 
         Finally
         End Try

@@ -162,7 +162,7 @@ Partial Public Class clsQuickBooks
 
                     ' A blank check number sends an empty RefNumber rather than leaving the field
                     ' unset.
-                    If Not drPayoutBillDetails.Cells("CheckNumber").Value Is Nothing And drPayoutBillDetails.Cells("CheckNumber").Value <> "" Then
+                    If Not drPayoutBillDetails.Cells("CheckNumber").Value Is Nothing AndAlso drPayoutBillDetails.Cells("CheckNumber").Value.ToString() <> "" Then
                         oPayBill.ORCheckPrint.RefNumber.SetValue(drPayoutBillDetails.Cells("CheckNumber").Value)
                     Else
                         oPayBill.ORCheckPrint.RefNumber.SetEmpty()

@@ -92,7 +92,7 @@ Partial Public Class clsQuickBooks
                         ' preceding lookup or add left in it.
                         sQBCustomerID = msCustTxnID
                     Else
-                        If AddCustomer(sCustomerNameForDraroLorCustomerID, CStr(InvoiceRow("CompanyAddr1")), CStr(InvoiceRow("CompanyAddr2")), CStr(InvoiceRow("CompanyCity")), CStr(InvoiceRow("CompanyState")), CStr(InvoiceRow("CompanyZIP"))) = False Then
+                        If AddCustomer(sCustomerNameForDraroLorCustomerID, InvoiceRow("CompanyAddr1").ToString(), InvoiceRow("CompanyAddr2").ToString(), InvoiceRow("CompanyCity").ToString(), InvoiceRow("CompanyState").ToString(), InvoiceRow("CompanyZIP").ToString()) = False Then
                             Return False
                         End If
                         sQBCustomerID = msCustTxnID
@@ -117,7 +117,7 @@ Partial Public Class clsQuickBooks
                 ' customer itself.
                 If InvoiceRow.IsNull("InvoiceNumber") = False Then
                     If IsJobFound(CStr(InvoiceRow("InvoiceNumber")), sCustomerNameForDraroLorCustomerID, sQBCustomerID.Trim()) = False Then
-                        If AddJob(CStr(InvoiceRow("InvoiceNumber")), sQBCustomerID, sCustomerNameForDraroLorCustomerID, CStr(InvoiceRow("CompanyAddr1")), CStr(InvoiceRow("CompanyAddr2")), CStr(InvoiceRow("CompanyCity")), CStr(InvoiceRow("CompanyState")), CStr(InvoiceRow("CompanyZIP"))) = False Then
+                        If AddJob(CStr(InvoiceRow("InvoiceNumber")), sQBCustomerID, sCustomerNameForDraroLorCustomerID, InvoiceRow("CompanyAddr1").ToString(), InvoiceRow("CompanyAddr2").ToString(), InvoiceRow("CompanyCity").ToString(), InvoiceRow("CompanyState").ToString(), InvoiceRow("CompanyZIP").ToString()) = False Then
                             Return False
                         Else
                             ' When the customer-job setting is on, the job's ListID replaces the
@@ -211,8 +211,9 @@ Partial Public Class clsQuickBooks
                 '---------------------------------------------------------------------------
 HandleClassMapping:
             Catch ex As Exception
-                ' Class-mapping errors are only shown. They never stop the invoice export.
+                ' Class-mapping errors are shown. They stop the invoice export only in mode 2.
                 MessageBox.Show("While exporting invoice: " & InvoiceRow("InvoiceNumber") & "..." & General.NewLineWithTab() & ex.Message, "AddInvoice")
+                If My.Settings.UseFileCodeAsClassCodeNew = 2 Then Return False
             End Try
 
             '--------------------------------------------------------------------------------------------------------------
@@ -248,7 +249,7 @@ HandleClassMapping:
                 sQBItemName = sQBItemName.Replace(":", String.Empty)
                 'If it item is not found
                 If IsItemFound(sQBItemName) = False Then
-                    If AddServiceItem(sQBItemName, CStr(oInvoiceDetailsRow("invLineDescription"))) = False Then
+                    If AddServiceItem(sQBItemName, oInvoiceDetailsRow("invLineDescription").ToString()) = False Then
                         Return False
                     End If
                 End If

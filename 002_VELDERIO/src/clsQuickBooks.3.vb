@@ -102,7 +102,7 @@ Partial Public Class clsQuickBooks
                         sQBCustomerListID = msCustTxnID
                     Else
                         'Create customer in QB using Address Details
-                        If Me.AddCustomer(FtracCompanyName, InvoiceRow("CompanyAddr1"), InvoiceRow("CompanyAddr2"), InvoiceRow("CompanyCity"), InvoiceRow("CompanyState"), InvoiceRow("CompanyZIP")) = False Then
+                        If Me.AddCustomer(FtracCompanyName, InvoiceRow("CompanyAddr1").ToString(), InvoiceRow("CompanyAddr2").ToString(), InvoiceRow("CompanyCity").ToString(), InvoiceRow("CompanyState").ToString(), InvoiceRow("CompanyZIP").ToString()) = False Then
                             Return False
                         End If
                         sQBCustomerListID = msCustTxnID
@@ -126,7 +126,7 @@ Partial Public Class clsQuickBooks
                 If InvoiceRow.IsNull("InvoiceNumber") = False Then
                     'Check Invoice's Associated Job is exist in QB
                     If Me.IsJobFound(InvoiceRow("InvoiceNumber"), FtracCompanyName, sQBCustomerListID.Trim()) = False Then
-                        If Me.AddJob(InvoiceRow("InvoiceNumber"), sQBCustomerListID, FtracCompanyName, InvoiceRow("CompanyAddr1"), InvoiceRow("CompanyAddr2"), InvoiceRow("CompanyCity"), InvoiceRow("CompanyState"), InvoiceRow("CompanyZIP")) = False Then
+                        If Me.AddJob(InvoiceRow("InvoiceNumber"), sQBCustomerListID, FtracCompanyName, InvoiceRow("CompanyAddr1").ToString(), InvoiceRow("CompanyAddr2").ToString(), InvoiceRow("CompanyCity").ToString(), InvoiceRow("CompanyState").ToString(), InvoiceRow("CompanyZIP").ToString()) = False Then
                             Return False
                         End If
                         sJobListID = msJobListID
@@ -187,6 +187,7 @@ Partial Public Class clsQuickBooks
                 End If
             Catch Exp As Exception
                 MessageBox.Show("While exporting invoice: " & InvoiceRow("InvoiceNumber") & "..." & General.NewLineWithTab() & Exp.Message, "UpdateInvoice")
+                If My.Settings.UseFileCodeAsClassCodeNew = 2 Then Return False
             End Try
 
             ' This first pass checks every line and creates missing items before any request is
@@ -218,7 +219,7 @@ Partial Public Class clsQuickBooks
                 'Check if an item associated with invoice detail rows
                 'is exist in qb
                 If (Me.IsItemFound(sServiceItem) = False) Then
-                    If Me.AddServiceItem(sServiceItem, rowInvoiceDetails("invLineDescription")) = False Then
+                    If Me.AddServiceItem(sServiceItem, rowInvoiceDetails("invLineDescription").ToString()) = False Then
                         Return False
                     End If
                 End If

@@ -80,7 +80,7 @@ Partial Public Class clsQuickBooks
                     If IsCustomerFound(FTCompanyName) Then
                         strQBCustomerListID = msCustTxnID
                     Else
-                        Dim bIsCustAdded As Boolean = AddCustomer(FTCompanyName, InvoiceRow("CompanyAddr1"), InvoiceRow("CompanyAddr2"), InvoiceRow("CompanyCity"), InvoiceRow("CompanyState"), InvoiceRow("CompanyZIP"))
+                        Dim bIsCustAdded As Boolean = AddCustomer(FTCompanyName, InvoiceRow("CompanyAddr1").ToString(), InvoiceRow("CompanyAddr2").ToString(), InvoiceRow("CompanyCity").ToString(), InvoiceRow("CompanyState").ToString(), InvoiceRow("CompanyZIP").ToString())
                         If bIsCustAdded = False Then
                             Return _returnValue
                         End If
@@ -99,7 +99,7 @@ Partial Public Class clsQuickBooks
                 ' Both branches take msJobListID, so it must hold the job found or added by the
                 ' call just made.
                 If IsJobFound(InvoiceRow("InvoiceNumber"), FTCompanyName, strQBCustomerListID.Trim) = False Then
-                    Dim bIsJobAdded As Boolean = AddJob(InvoiceRow("InvoiceNumber"), strQBCustomerListID, FTCompanyName, InvoiceRow("CompanyAddr1"), InvoiceRow("CompanyAddr2"), InvoiceRow("CompanyCity"), InvoiceRow("CompanyState"), InvoiceRow("CompanyZIP"))
+                    Dim bIsJobAdded As Boolean = AddJob(InvoiceRow("InvoiceNumber"), strQBCustomerListID, FTCompanyName, InvoiceRow("CompanyAddr1").ToString(), InvoiceRow("CompanyAddr2").ToString(), InvoiceRow("CompanyCity").ToString(), InvoiceRow("CompanyState").ToString(), InvoiceRow("CompanyZIP").ToString())
                     If bIsJobAdded = False Then
                         Return _returnValue
                     End If

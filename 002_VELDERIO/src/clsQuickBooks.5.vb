@@ -40,12 +40,12 @@ Partial Public Class clsQuickBooks
         bUseIsTaxable = False
 
         ' 00304
-        Dim sReason As String = "There is an invalid reference to QuickBooks InvoiceLineItem SalesTaxCode """ & msTaxID & _
+        Dim sReason As String = "There is an invalid reference to QuickBooks InvoiceLineItem SalesTaxCode """ & msNonTaxID & _
             """ in the Invoice line." & _
             "  QuickBooks error message: You can't set taxable if Sales tax is turned off or the item is not a taxable item type."
-        ' Both texts embed msTaxID as it stands when the function starts, so they match only when
-        ' QuickBooks reports that same code.
-        Dim sReason2 As String = "There is an invalid reference to QuickBooks item line sales tax code ref """ & msTaxID & _
+        ' Both texts embed msNonTaxID, the code the line is tagged with, as it stands when the
+        ' function starts, so they match only when QuickBooks reports that same code.
+        Dim sReason2 As String = "There is an invalid reference to QuickBooks item line sales tax code ref """ & msNonTaxID & _
             """ in the Invoice." & _
             "  QuickBooks error message: You can't set taxable if Sales tax is turned off or the item is not a taxable item type."
 
@@ -96,7 +96,7 @@ Partial Public Class clsQuickBooks
                     If IsCustomerFound(strQBCompanyName) Then
                         lsQBCustID = msCustTxnID
                     Else
-                        If AddCustomer(strQBCompanyName, CStr(InvoiceRow("CompanyAddr1")), CStr(InvoiceRow("CompanyAddr2")), CStr(InvoiceRow("CompanyCity")), CStr(InvoiceRow("CompanyState")), CStr(InvoiceRow("CompanyZIP"))) = False Then
+                        If AddCustomer(strQBCompanyName, InvoiceRow("CompanyAddr1").ToString(), InvoiceRow("CompanyAddr2").ToString(), InvoiceRow("CompanyCity").ToString(), InvoiceRow("CompanyState").ToString(), InvoiceRow("CompanyZIP").ToString()) = False Then
                             Return False
                         End If
                         lsQBCustID = msCustTxnID
@@ -118,7 +118,7 @@ Partial Public Class clsQuickBooks
                 ' Found or added, the job ID is read from msJobListID right after the call.
                 If IsJobFound(CStr(InvoiceRow("InvoiceNumber")), strQBCompanyName, lsQBCustID.Trim()) = False Then
 
-                    If AddJob(CStr(InvoiceRow("InvoiceNumber")), lsQBCustID, strQBCompanyName, CStr(InvoiceRow("CompanyAddr1")), CStr(InvoiceRow("CompanyAddr2")), CStr(InvoiceRow("CompanyCity")), CStr(InvoiceRow("CompanyState")), CStr(InvoiceRow("CompanyZIP"))) = False Then
+                    If AddJob(CStr(InvoiceRow("InvoiceNumber")), lsQBCustID, strQBCompanyName, InvoiceRow("CompanyAddr1").ToString(), InvoiceRow("CompanyAddr2").ToString(), InvoiceRow("CompanyCity").ToString(), InvoiceRow("CompanyState").ToString(), InvoiceRow("CompanyZIP").ToString()) = False Then
                         Return False
                     End If
                     lsQBJobListID = msJobListID

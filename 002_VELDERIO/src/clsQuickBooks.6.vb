@@ -104,7 +104,7 @@ Partial Public Class clsQuickBooks
                     If IsCustomerFound(termsID) = True Then
                         customerID = msCustTxnID
                     Else
-                        If AddCustomer(termsID, InvoiceRow("CompanyAddr1"), InvoiceRow("CompanyAddr2"), InvoiceRow("CompanyCity"), InvoiceRow("CompanyState"), InvoiceRow("CompanyZIP")) = False Then
+                        If AddCustomer(termsID, InvoiceRow("CompanyAddr1").ToString(), InvoiceRow("CompanyAddr2").ToString(), InvoiceRow("CompanyCity").ToString(), InvoiceRow("CompanyState").ToString(), InvoiceRow("CompanyZIP").ToString()) = False Then
                             Return False
                         Else
                             customerID = msCustTxnID
@@ -142,7 +142,7 @@ Partial Public Class clsQuickBooks
 
                 ' IsJobFound and AddJob leave the job list ID in msJobListID.
                 If Not IsJobFound(jobKey, termsID, customerID.Trim()) Then
-                    If AddJob(jobKey, customerID, termsID, InvoiceRow("CompanyAddr1"), InvoiceRow("CompanyAddr2"), InvoiceRow("CompanyCity"), InvoiceRow("CompanyState"), InvoiceRow("CompanyZIP")) = False Then
+                    If AddJob(jobKey, customerID, termsID, InvoiceRow("CompanyAddr1").ToString(), InvoiceRow("CompanyAddr2").ToString(), InvoiceRow("CompanyCity").ToString(), InvoiceRow("CompanyState").ToString(), InvoiceRow("CompanyZIP").ToString()) = False Then
                         Return False
                     Else
 

@@ -87,7 +87,7 @@ Partial Public Class clsQuickBooks
                             sQBCustomerID = msCustTxnID
                         Else
 
-                            If Not AddCustomer(msCompanyName, CStr(InvoiceRow("CompanyAddr1")), CStr(InvoiceRow("CompanyAddr2")), CStr(InvoiceRow("CompanyCity")), CStr(InvoiceRow("CompanyState")), CStr(InvoiceRow("CompanyZIP"))) Then
+                            If Not AddCustomer(msCompanyName, InvoiceRow("CompanyAddr1").ToString(), InvoiceRow("CompanyAddr2").ToString(), InvoiceRow("CompanyCity").ToString(), InvoiceRow("CompanyState").ToString(), InvoiceRow("CompanyZIP").ToString()) Then
                                 Return False
                             End If
                             sQBCustomerID = msCustTxnID
@@ -124,7 +124,7 @@ Partial Public Class clsQuickBooks
                 Dim isCustomerJobFound = IsJobFound(CustomerJobName, msCompanyName, sQBCustomerID.Trim)
                 If isCustomerJobFound = False Then
 
-                    If Not AddJob(CustomerJobName, sQBCustomerID, msCompanyName, CStr(InvoiceRow("CompanyAddr1")), CStr(InvoiceRow("CompanyAddr2")), CStr(InvoiceRow("CompanyCity")), CStr(InvoiceRow("CompanyState")), CStr(InvoiceRow("CompanyZIP"))) Then
+                    If Not AddJob(CustomerJobName, sQBCustomerID, msCompanyName, InvoiceRow("CompanyAddr1").ToString(), InvoiceRow("CompanyAddr2").ToString(), InvoiceRow("CompanyCity").ToString(), InvoiceRow("CompanyState").ToString(), InvoiceRow("CompanyZIP").ToString()) Then
                         'if a job was not added to QB the invoice update cannot go on, so return here
                         Return False
                     End If
@@ -321,12 +321,11 @@ Partial Public Class clsQuickBooks
                 invoiceAmount = invoiceAmount + Val(invLine("InvLineAmt"))
             Next
             If Not InvoiceRow("taxAuto") Is Nothing Then
-                ' CInt is used as a Boolean here, so any nonzero value counts as true. It also
-                ' rounds, so a tax of 0.4 counts as zero and is left out, while 12.5 is added in
-                ' full.
+                ' CInt and CDbl are used as Booleans here, so any nonzero value counts as true; a
+                ' tax of 0.4 is added as well as 12.5.
                 If Not InvoiceRow.IsNull("taxAuto") AndAlso CInt(InvoiceRow("taxAuto")) Then
                     If Not InvoiceRow("invoiceTax") Is Nothing Then
-                        If Not InvoiceRow.IsNull("invoiceTax") AndAlso CInt(InvoiceRow("invoiceTax")) Then
+                        If Not InvoiceRow.IsNull("invoiceTax") AndAlso CDbl(InvoiceRow("invoiceTax")) Then
                             invoiceAmount = invoiceAmount + (InvoiceRow("invoiceTax"))
                         End If
                     End If

@@ -87,8 +87,8 @@ Partial Public Class clsQuickBooks
                         strQBCustListID = msCustTxnID
                     Else
                         'Add a new customer.
-                        If Not AddCustomer(strACName, CStr(InvoiceRow("CompanyAddr1")), CStr(InvoiceRow("CompanyAddr2")), CStr(InvoiceRow("CompanyCity")), _
-                                            CStr(InvoiceRow("CompanyState")), CStr(InvoiceRow("CompanyZIP"))) Then
+                        If Not AddCustomer(strACName, InvoiceRow("CompanyAddr1").ToString(), InvoiceRow("CompanyAddr2").ToString(), InvoiceRow("CompanyCity").ToString(), _
+                                            InvoiceRow("CompanyState").ToString(), InvoiceRow("CompanyZIP").ToString()) Then
                             Return False
                         End If
                         strQBCustListID = msCustTxnID
@@ -117,7 +117,7 @@ Partial Public Class clsQuickBooks
                 ' job just added.
                 If Not IsJobFound(InvoiceRow("InvoiceNumber"), strACName, strQBCustListID.Trim) Then
                     'If not found in the company file then create this customer job.
-                    If Not AddJob(InvoiceRow("InvoiceNumber"), strQBCustListID, strACName, InvoiceRow("CompanyAddr1"), InvoiceRow("CompanyAddr2"), InvoiceRow("CompanyCity"), InvoiceRow("CompanyState"), InvoiceRow("CompanyZIP")) Then
+                    If Not AddJob(InvoiceRow("InvoiceNumber"), strQBCustListID, strACName, InvoiceRow("CompanyAddr1").ToString(), InvoiceRow("CompanyAddr2").ToString(), InvoiceRow("CompanyCity").ToString(), InvoiceRow("CompanyState").ToString(), InvoiceRow("CompanyZIP").ToString()) Then
                         Return False
                     End If
                     strJobListID = msJobListID
@@ -200,7 +200,7 @@ Partial Public Class clsQuickBooks
                 InvoiceAddRq.CustomerRef.ListID.SetValue(strQBCustListID.Trim)
             End If
 
-            sErrMsg = InvoiceRow("ClaimFileID")
+            sErrMsg = InvoiceRow("ClaimFileID").ToString()
             ' RefNumber takes the last 11 characters of ClaimFileID. A 15-character ID keeps its
             ' last 11, starting at index 4. The same text is used in the success message.
             If Not String.IsNullOrEmpty(sErrMsg) AndAlso sErrMsg.Length > 11 Then sErrMsg = sErrMsg.Substring(sErrMsg.Length - 11, 11)

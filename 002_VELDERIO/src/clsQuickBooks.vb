@@ -211,7 +211,7 @@ Partial Public Class clsQuickBooks
 
         Dim supportedVersion As String
         Try
-            If sessMgr Is Nothing Then
+            If sessMgr Is Nothing OrElse Not mbQBSessionBegun Then
                 sessMgr = New QBSessionManager()
                 ' mbQBOpened is set as soon as the connection opens and mbQBSessionBegun only
                 ' after the session is up, so CloseQuickBooks in the Catch below ends a session
@@ -244,6 +244,7 @@ Partial Public Class clsQuickBooks
                 msTaxID = GetTaxListID(True)
                 msNonTaxID = GetTaxListID(False)
             Else
+                mbQBOpened = True
                 bResult = True
             End If
         Catch ex As Exception

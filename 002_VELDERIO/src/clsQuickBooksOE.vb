@@ -16,9 +16,9 @@ Public Class clsQuickBooksOE
         mbQBOpened = False
 
         Try
-            ' The connection and session are opened only once. Later calls reuse the existing
-            ' sessMgr and MsgRq and only refresh the Check payment method ID.
-            If sessMgr Is Nothing Then
+            ' The connection and session are opened only once while the session lasts. Later calls
+            ' reuse the existing sessMgr and MsgRq and only refresh the Check payment method ID.
+            If sessMgr Is Nothing OrElse Not mbQBSessionBegun Then
                 sessMgr = New QBFC7Lib.QBSessionManager
                 'Set up the necessary properties for the connection with application name as sApplicationName and 
                 'the connection type Next,open the connection and begin the session with QuickBooks
@@ -44,6 +44,7 @@ Public Class clsQuickBooksOE
                 MsgRq = sessMgr.CreateMsgSetRequest(msCountry, msQBXMLMajorVersion, msQBXMLMinorVersion)
                 MsgRq.Attributes.OnError = ENRqOnError.roeStop
             Else
+                mbQBOpened = True
                 bStatus = True
             End If
 
@@ -110,7 +111,7 @@ Public Class clsQuickBooksOE
                         If IsCustomerFound(CStr(InvoiceRow("CompanyName"))) Then
                             sCustomerID = msCustTxnID
                         Else
-                            If AddCustomer(CStr(InvoiceRow("CompanyName")), CStr(InvoiceRow("CompanyAddr1")), CStr(InvoiceRow("CompanyAddr2")), CStr(InvoiceRow("CompanyCity")), CStr(InvoiceRow("CompanyState")), CStr(InvoiceRow("CompanyZIP"))) Then
+                            If AddCustomer(CStr(InvoiceRow("CompanyName")), InvoiceRow("CompanyAddr1").ToString(), InvoiceRow("CompanyAddr2").ToString(), InvoiceRow("CompanyCity").ToString(), InvoiceRow("CompanyState").ToString(), InvoiceRow("CompanyZIP").ToString()) Then
                                 sCustomerID = msCustTxnID
                             Else
                                 Return False
@@ -306,7 +307,7 @@ Public Class clsQuickBooksOE
             MsgRq.Attributes.OnError = ENRqOnError.roeStop
             ItemServiceAddRq = MsgRq.AppendItemServiceAddRq()
             ItemServiceAddRq.Name.SetValue(Name)
-            ItemServiceAddRq.ORSalesPurchase.SalesOrPurchase.Desc.SetEmpty()
+            ItemServiceAddRq.ORSalesPurchase.SalesOrPurchase.Desc.SetValue(Description)
             ItemServiceAddRq.ORSalesPurchase.SalesOrPurchase.AccountRef.ListID.SetValue(sAccountID)
             'We send the request to QuickBooks 
             responseMsgSet = sessMgr.DoRequests(MsgRq)

@@ -85,8 +85,8 @@ Partial Public Class clsQuickBooks
 
                     Else
                         'Add customer
-                        If Not AddCustomer(sInvoiceCUtomerName, InvoiceRow("CompanyAddr1"), InvoiceRow("CompanyAddr2"), InvoiceRow("CompanyCity"), _
-                                                     InvoiceRow("CompanyState"), InvoiceRow("CompanyZIP")) Then
+                        If Not AddCustomer(sInvoiceCUtomerName, InvoiceRow("CompanyAddr1").ToString(), InvoiceRow("CompanyAddr2").ToString(), InvoiceRow("CompanyCity").ToString(), _
+                                                     InvoiceRow("CompanyState").ToString(), InvoiceRow("CompanyZIP").ToString()) Then
                             Return False
                         End If
 
@@ -115,8 +115,8 @@ Partial Public Class clsQuickBooks
             'Adding job to customer
             If My.Settings.UseCustomerJob AndAlso Not InvoiceRow.IsNull("InvoiceNumber") Then
                 If Not IsJobFound(InvoiceRow.Item("InvoiceNumber"), sInvoiceCUtomerName, sCustListTxnID.Trim()) Then
-                    If Not AddJob(InvoiceRow.Item("InvoiceNumber"), sCustListTxnID, sInvoiceCUtomerName, InvoiceRow.Item("CompanyAddr1"), InvoiceRow("CompanyAddr2"), _
-                                 InvoiceRow("CompanyCity"), InvoiceRow("CompanyState"), InvoiceRow("CompanyZIP")) Then
+                    If Not AddJob(InvoiceRow.Item("InvoiceNumber"), sCustListTxnID, sInvoiceCUtomerName, InvoiceRow.Item("CompanyAddr1").ToString(), InvoiceRow("CompanyAddr2").ToString(), _
+                                 InvoiceRow("CompanyCity").ToString(), InvoiceRow("CompanyState").ToString(), InvoiceRow("CompanyZIP").ToString()) Then
                         Return False
                     End If
 
@@ -220,8 +220,8 @@ Partial Public Class clsQuickBooks
             End If
 
             ' The reference number keeps the last 11 characters, e.g. a 15-character ID drops its
-            ' first 4. A DBNull ClaimFileID throws on assignment.
-            Dim sRefNumber As String = InvoiceRow.Item("ClaimFileID")
+            ' first 4. A DBNull ClaimFileID gives an empty one.
+            Dim sRefNumber As String = InvoiceRow.Item("ClaimFileID").ToString()
             If Not String.IsNullOrEmpty(sRefNumber) AndAlso sRefNumber.Length > 11 Then
                 sRefNumber = sRefNumber.Substring(sRefNumber.Length - 11, 11)
             End If

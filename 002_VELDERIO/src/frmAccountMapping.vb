@@ -86,6 +86,10 @@ Public Class frmAccountMapping
     End Sub
 
     Private Sub btnMap_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMap.Click
+        If cmbQBAcctName.SelectedValue Is Nothing Then
+            MessageBox.Show("Please, select QuickBooks account", Me.Text)
+            Exit Sub
+        End If
         Me.qbacctid = CStr(cmbQBAcctName.SelectedValue)
         ' Callers should read these flags rather than DialogResult, because closing a modal form
         ' leaves DialogResult as Cancel even after Map.

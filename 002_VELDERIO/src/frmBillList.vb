@@ -292,7 +292,7 @@ Public Class frmBillList
         Try
             FillBills()
         Catch ex As Exception
-
+            MessageBox.Show("Error in showing invoices..." & ex.Message, Me.Text)
         Finally
             Me.Cursor = Cursors.Default
         End Try

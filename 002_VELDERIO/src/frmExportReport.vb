@@ -180,7 +180,7 @@ Public Class frmExportReport
             sw.Close()
 
         Catch ex As Exception
-
+            Throw
         Finally
             sw.Close()
         End Try

@@ -199,12 +199,12 @@ Public Class frmLogin
             tokens = pVersion.Trim().Split(".")
 
             'use padding to adjust the verison to a standard number of digits, then concatenate
-            '01.02.34.56 becomes 0102034056
-            '09.50.200.67 becomes 0950200067
+            '01.02.34.56 becomes 010203400056
+            '09.50.200.67 becomes 095020000067
             fullVersion = tokens(0)
             fullVersion += Format(Integer.Parse(tokens(1)), "00")
             fullVersion += Format(Integer.Parse(tokens(2)), "000")
-            fullVersion += Format(Integer.Parse(tokens(3)), "000")
+            fullVersion += Format(Integer.Parse(tokens(3)), "00000")
             result = CLng(fullVersion)
         End If
 

@@ -132,6 +132,8 @@ Public Class frmMain
                 dtInvHdr = dsInv.Tables("InvHdr")
                 dtInvDet = dsInv.Tables("InvDet")
                 dtInvPay = dsInv.Tables("InvPay")
+            Else
+                dtInvHdr = Nothing
             End If
 
             If dtInvHdr Is Nothing Then
@@ -282,6 +284,7 @@ Public Class frmMain
             End If
             General.GetClassDataset()
         Catch ex As Exception
+            MessageBox.Show("Error in showing invoices..." & ex.Message, Me.Text)
         Finally
             Me.Cursor = Cursors.Default
         End Try
@@ -363,7 +366,9 @@ Public Class frmMain
 
 
                         Next
-                        objWS.SaveInvoiceQBData(General.CompanyID, objQbs.GetExportedInvoiceList, General.UserName, General.Password)
+                        If Not objWS.SaveInvoiceQBData(General.CompanyID, objQbs.GetExportedInvoiceList, General.UserName, General.Password) Then
+                            MessageBox.Show("Error in processing invoice to mark as exported...", Me.Text, MessageBoxButtons.OK)
+                        End If
                     End If
                 End If
 
@@ -1014,6 +1019,7 @@ LastLine:
 
                 For RowCnt = 0 To dgInv.Rows.Count - 1
                     ColorValue = dgInv.Item("chkPen", RowCnt).Value
+                    If IsDBNull(ColorValue) Then ColorValue = 0
                     ' Rows with InvoicePendingReview = 1 are greyed and tagged on their first
                     ' cell. Other rows are not restyled.
                     If ColorValue = 1 Then

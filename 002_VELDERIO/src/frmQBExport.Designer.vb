@@ -255,7 +255,7 @@ Partial Class frmQBExport
         Me.Label7.Size = New System.Drawing.Size(21, 15)
         Me.Label7.TabIndex = 2
         Me.Label7.Text = "&To"
-        Me.Label7.Visible = False
+        Me.Label7.Visible = True
         '
         'btnShowInvoices
         '

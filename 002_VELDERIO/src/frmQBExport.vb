@@ -49,11 +49,12 @@ Public Class frmQBExport
             cmbAcc.DisplayMember = "FullName"
             cmbAcc.ValueMember = "ListId"
             cmbAcc.SelectedIndex = 0
+            GetDefaultExpAccounts()
             AddHandler cmbAcc.SelectedIndexChanged, AddressOf Me.cmbAcc_SelectedIndexChanged
         Catch ex As Exception
             MessageBox.Show("Error in filling expence accounts..." & ControlChars.CrLf & ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
-            objQuickBooks.CloseQuickBooks()
+            If objQuickBooks IsNot Nothing Then objQuickBooks.CloseQuickBooks()
             objQuickBooks = Nothing
         End Try
 
@@ -128,10 +129,10 @@ Public Class frmQBExport
 
                 ShowStatus("Exporting Bills...")
                 Try
-                    ExportBills(iSelectedBillCount)
-                    ' Counts errors raised inside the QuickBooks class. An exception here adds
-                    ' only one more.
-                    iErrorCount = objQuickBooks.ErrorCount
+                    ExportBills(iSelectedBillCount, iErrorCount)
+                    ' Adds the errors raised inside the QuickBooks class to the rows that threw. An
+                    ' exception here adds only one more.
+                    iErrorCount += objQuickBooks.ErrorCount
                 Catch ex As Exception
                     MessageBox.Show("Error in exporting bills to QuickBooks..." & NewLine() & ex.Message, Me.Text)
                     WriteLog("Error: While exporting bills to QuickBooks... " & NewLineWithTab() & ex.Message)
@@ -279,7 +280,7 @@ Public Class frmQBExport
             FillInvoiceGrid(dtpFrom.Text, dtpTo.Text)
             chkAll.Checked = False
         Catch ex As Exception
-
+            Throw ex
         End Try
     End Sub
     ''' <summary>
@@ -416,7 +417,7 @@ Public Class frmQBExport
     ''' Exports each ticked row. One clsBillDetails is reused, and every field is overwritten per
     ''' row, so no value carries over from the previous bill.
     ''' </summary>
-    Private Sub ExportBills(ByVal iSelectedBillCount As Integer)
+    Private Sub ExportBills(ByVal iSelectedBillCount As Integer, ByRef iErrorCount As Integer)
         Dim iProcessedBills As Integer = 0
         Dim iRowIdx As Integer
         Dim objBill As clsBillDetails
@@ -473,6 +474,7 @@ Public Class frmQBExport
                         iProcessedBills += 1
                     Catch ex As Exception
                         WriteLog("Error: " & ex.Message)
+                        iErrorCount += 1
                     End Try
                 End If
             End If

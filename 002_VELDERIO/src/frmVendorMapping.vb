@@ -117,10 +117,14 @@ Public Class frmVendorMapping
     End Sub
 
     Private Sub btnMap_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMap.Click
+        If cmbQBVendName.SelectedValue Is Nothing Then
+            MessageBox.Show("Please, select QuickBooks vendor", Me.Text)
+            Exit Sub
+        End If
         bVendMap = True
         bVendAdd = False
         bVendCancel = False
-        ' Gives the Vendid of the chosen row, or Nothing when the list is empty.
+        ' Gives the Vendid of the chosen row.
         qbvendid = CType(cmbQBVendName.SelectedValue, String)
         Me.Close()
     End Sub
