@@ -95,7 +95,7 @@ Public Class Service
             Dim hdr As DataRow = CopyRow(dtHdr, inv)
             Dim client As DataRow = Find("Client", sCompanyID, "CompanyName", Text(inv, "CompanyName"))
             For Each sColumn As String In {"CompanyAddr1", "CompanyAddr2", "CompanyCity", "CompanyState", "CompanyZIP"}
-                hdr(sColumn) = If(client Is Nothing, "", Text(client, sColumn))
+                hdr(sColumn) = If(client Is Nothing, "", NullIfEmpty(Text(client, sColumn)))
             Next
             If client IsNot Nothing Then hdr("QBListID") = client("QBListID")
             Dim adj As DataRow = Find("Adjuster", sCompanyID, "AdjID", Text(inv, "AdjID"))
