@@ -48,5 +48,24 @@ namespace LiveUpdate.Tests
         {
             Assert.Contains("Error in updating", Run("package.zip"));
         }
+
+        [Fact]
+        public void CorruptPackageEndsInErrorMessageAndDoesNotStartProgram()
+        {
+            var dir = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName());
+            Directory.CreateDirectory(dir);
+            var zip = Path.Combine(dir, "package.zip");
+            File.WriteAllText(zip, "not a zip");
+            var program = Path.Combine(dir, "program.sh");
+            File.WriteAllText(program, "#!/bin/sh\ntouch \"$(dirname \"$0\")/started\"\n");
+            Process.Start("chmod", "+x \"" + program + "\"").WaitForExit();
+
+            var output = Run("\"" + zip + "\"", "\"" + program + "\"");
+
+            Assert.Contains("Error in updating", output);
+            Assert.DoesNotContain("updated successfully", output);
+            Thread.Sleep(1000);
+            Assert.False(File.Exists(Path.Combine(dir, "started")));
+        }
     }
 }
