@@ -15,24 +15,17 @@ Public Class UpdateTests
     Private ReadOnly app As String = Path.Combine(work, "app")
     Private xvfb As Process
     Private display As String
+    Private url As String
 
     <Fact>
     Public Sub NewerVersionAtLoginIsDownloadedAndUnpackedByLiveUpdateWhichStartsVelderioAgain()
         ' A stand-in of its own that reports a newer version and serves a package with a new file.
-        Dim svc As String = Path.Combine(work, "svc")
+        Dim service As Process = StartService("1.0.1.0")
         Directory.CreateDirectory(Path.Combine(work, "package"))
-        Directory.CreateDirectory(Path.Combine(svc, "downloads"))
         File.WriteAllText(Path.Combine(work, "package", "ReleaseNotes.txt"), "1.0.1.0")
-        ZipFile.CreateFromDirectory(Path.Combine(work, "package"), Path.Combine(svc, "downloads", "VELDERIO_Update.zip"))
-        File.WriteAllText(Path.Combine(svc, "VELDERIOData.xml"), File.ReadAllText(DataFile).Replace("""LatestVersion"" Value=""1.0.0.0""", """LatestVersion"" Value=""1.0.1.0"""))
-        Dim listener As New TcpListener(IPAddress.Loopback, 0)
-        listener.Start()
-        Dim port As Integer = CType(listener.LocalEndpoint, IPEndPoint).Port
-        listener.Stop()
-        Dim service As Process = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(Root, "stubs", "VELDERIOService", "bin", "Debug", "net48", "VELDERIOService.exe") & """ " & port & " """ & Path.Combine(svc, "VELDERIOData.xml") & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        service.StandardOutput.ReadLine()
+        ZipFile.CreateFromDirectory(Path.Combine(work, "package"), Path.Combine(work, "svc", "downloads", "VELDERIO_Update.zip"))
         Try
-            StartProgram("http://127.0.0.1:" & port & "/VELDERIOService.asmx")
+            StartProgram(url)
             Assert.True(WaitFor(Function() Named("Update Information").Any(), 30), "no update message")
             Xdotool("windowfocus", Named("Update Information").First())
             Xdotool("key", "Return")
@@ -47,19 +40,44 @@ Public Class UpdateTests
         End Try
     End Sub
 
-    <Fact>
-    Public Sub SameVersionAtLoginGoesStraightToTheMenu()
-        File.WriteAllText(Path.Combine(Path.GetDirectoryName(DataFile), "downloads", "VELDERIO_Update.zip"), "")
+    ''' <summary>
+    ''' The program is 1.0.0.0: a revision of five digits does not outweigh a lower minor version.
+    ''' </summary>
+    <Theory>
+    <InlineData("1.0.0.0")>
+    <InlineData("0.9.0.10000")>
+    Public Sub SameOrOlderVersionAtLoginGoesStraightToTheMenu(ByVal version As String)
+        Dim service As Process = StartService(version)
+        File.WriteAllText(Path.Combine(work, "svc", "downloads", "VELDERIO_Update.zip"), "")
         Try
-            StartProgram(Global.VELDERIO.My.Settings.WebServiceURL)
+            StartProgram(url)
             Assert.True(WaitFor(Function() Named("&Invoices").Any(), 30), "no menu")
             Assert.Contains("Logged in user: admin", File.ReadAllText(Path.Combine(app, "Logs", "VELDERIO.log")))
             Assert.False(File.Exists(Path.Combine(app, "VELDERIO_Update.zip")))
             Assert.Equal(1, Starts())
         Finally
             StopProgram()
+            service.Kill()
+            service.WaitForExit()
         End Try
     End Sub
+
+    ''' <summary>
+    ''' A FileTrac stand-in of its own, at url, whose data report the given latest version and
+    ''' which serves the packages put in work/svc/downloads.
+    ''' </summary>
+    Private Function StartService(ByVal pVersion As String) As Process
+        Dim svc As String = Path.Combine(work, "svc")
+        Directory.CreateDirectory(Path.Combine(svc, "downloads"))
+        File.WriteAllText(Path.Combine(svc, "VELDERIOData.xml"), File.ReadAllText(DataFile).Replace("""LatestVersion"" Value=""1.0.0.0""", """LatestVersion"" Value=""" & pVersion & """"))
+        Dim listener As New TcpListener(IPAddress.Loopback, 0)
+        listener.Start()
+        Dim port As Integer = CType(listener.LocalEndpoint, IPEndPoint).Port
+        listener.Stop()
+        url = "http://127.0.0.1:" & port & "/VELDERIOService.asmx"
+        StartService = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(Root, "stubs", "VELDERIOService", "bin", "Debug", "net48", "VELDERIOService.exe") & """ " & port & " """ & Path.Combine(svc, "VELDERIOData.xml") & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        StartService.StandardOutput.ReadLine()
+    End Function
 
     ''' <summary>
     ''' Copies the program's folder, points its config at the service, starts it on a display of its
