@@ -78,6 +78,39 @@ Public Class CheckTests
     End Sub
 
     <Fact>
+    Public Sub VendorThatQuickBooksRefusesToAddLeavesTheCheckUnexportedAndUnmapped()
+        AddToQB("<Vendor><ListID>40-1700000000</ListID><EditSequence>1</EditSequence><Name>Office Depot</Name><FullName>Office Depot</FullName><IsActive>true</IsActive></Vendor>")
+        Dim frm As frmCheckList = Open()
+        Tick(frm.dgChkList, "selectone", "CheckID", 301)
+        Ui.Answer(Of frmVendorMapping)(Sub(f) f.btnAdd.PerformClick())
+        Ui.MessageAnswer = DialogResult.No
+        Ui.Run(Sub() frm.btnExportToQB.PerformClick())
+
+        Assert.StartsWith("There were some errors", Ui.Messages.Single())
+        Assert.Empty(QB("Check"))
+        Assert.Null(FT(DataFile, "CheckVendor", "VenderID", "21").Attribute("QBListID"))
+    End Sub
+
+    <Fact>
+    Public Sub MapWithAnEmptyAccountOrVendorListAsksForAChoiceAndCancelLeavesTheChecksUnexported()
+        Dim doc As XDocument = XDocument.Load(QBFile)
+        doc.Root.Elements().Where(Function(e) e.Name = "Vendor" OrElse CStr(e.Element("AccountType")) = "Bank").Remove()
+        doc.Save(QBFile)
+        Dim frm As frmCheckList = Open()
+        Tick(frm.dgChkList, "selectone", "CheckID", 301, 302)
+        Ui.Answer(Of frmVendorMapping)(Sub(f) InvoiceTests.ClickAfterItsMessage(f, f.btnMap, f.btnCancel))
+        Ui.Answer(Of frmAccountMapping)(Sub(f) InvoiceTests.ClickAfterItsMessage(f, f.btnMap, f.btnCancel))
+        Ui.MessageAnswer = DialogResult.No
+        Ui.Run(Sub() frm.btnExportToQB.PerformClick())
+
+        Assert.Equal({"Please, select QuickBooks vendor", "Please, select QuickBooks account"}, Ui.Messages.Take(2))
+        Assert.StartsWith("There were some errors", Ui.Messages(2))
+        Assert.Empty(QB("Check"))
+        Assert.Null(FT(DataFile, "CheckVendor", "VenderID", "21").Attribute("QBListID"))
+        Assert.Throws(Of InvalidOperationException)(Function() FT(DataFile, "Account", "Accounts", "Towing Expense"))
+    End Sub
+
+    <Fact>
     Public Sub MarkAsExportedTakesTheCheckOffTheListWithoutQuickBooks()
         Dim frm As frmCheckList = Open()
         Tick(frm.dgChkList, "selectone", "CheckID", 303)
