@@ -338,7 +338,7 @@ Public Class Service
         For Each row As DataRow In Rows("Payout", sCompanyID)
             If Not WaitsForExport(row) Then Continue For
             Dim payout As DataRow = CopyRow(dt, row)
-            payout("CheckNumber") = Text(row, "CheckNumber")
+            payout("CheckNumber") = NullIfEmpty(Text(row, "CheckNumber"))
             Dim adj As DataRow = Find("Adjuster", sCompanyID, "AdjID", Text(row, "UserID"))
             If adj IsNot Nothing Then
                 payout("UserFName") = adj("FName")

@@ -27,8 +27,8 @@ Friend Module BillData
     End Function
 
     ''' <summary>A row of the FileTrac data file, its columns as attributes.</summary>
-    Public Function FT(ByVal dataFile As String, ByVal table As String, ByVal key As String, ByVal value As String) As XElement
-        Return XDocument.Load(dataFile).Root.Elements(table).Single(Function(r) CStr(r.Attribute(key)) = value AndAlso CStr(r.Attribute("CompanyID")) = "1")
+    Public Function FT(ByVal dataFile As String, ByVal table As String, ByVal key As String, ByVal value As String, Optional ByVal company As String = "1") As XElement
+        Return XDocument.Load(dataFile).Root.Elements(table).Single(Function(r) CStr(r.Attribute(key)) = value AndAlso CStr(r.Attribute("CompanyID")) = company)
     End Function
 
     Public Sub Tick(ByVal grid As DataGridView, ByVal sel As String, ByVal key As String, ByVal ParamArray values() As Integer)
@@ -45,8 +45,8 @@ End Module
 Public Class BillTests
     Inherits Harness
 
-    Private Shared Function Open() As frmQBExport
-        Login("1")
+    Private Shared Function Open(Optional ByVal company As String = "1") As frmQBExport
+        Login(company)
         Dim frm As New frmQBExport
         frm.Show()
         frm.dtpFrom.Value = #11/1/2026#
@@ -122,6 +122,19 @@ Public Class BillTests
         Assert.Null(FT(DataFile, "Bill", "LogID", "402").Attribute("QBTxnID"))
         Assert.Contains("User has cancelled to add Vendor 'Maria Lopez'", File.ReadAllText(General.LogFileName))
         Assert.Equal({401, 402, 404}, Listed(frm.dgInv, "LogID"))
+    End Sub
+
+    <Fact>
+    Public Sub BillWhoseAdjusterHasNoLastNameIsReportedAsAnErrorNotAsExported()
+        Dim frm As frmQBExport = Open("1400")
+        frm.cmbAcc.SelectedValue = "7-1700000000"
+        Tick(frm.dgInv, "Sel", "LogID", 416)
+        Ui.MessageAnswer = DialogResult.No
+        Ui.Run(Sub() frm.btnExportToQB.PerformClick())
+
+        Assert.StartsWith("There were some errors", Ui.Messages.Single())
+        Assert.Empty(QB("Bill"))
+        Assert.Null(FT(DataFile, "Bill", "LogID", "416", "1400").Attribute("QBTxnID"))
     End Sub
 
     <Fact>

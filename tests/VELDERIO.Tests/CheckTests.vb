@@ -3,8 +3,8 @@ Imports System.Xml.Linq
 Public Class CheckTests
     Inherits Harness
 
-    Private Shared Function Open() As frmCheckList
-        Login("1")
+    Private Shared Function Open(Optional ByVal company As String = "1") As frmCheckList
+        Login(company)
         Dim frm As New frmCheckList
         Ui.Run(Sub() frm.Show())
         frm.cmbExpenseAcc.SelectedValue = "8-1700000000"
@@ -108,6 +108,23 @@ Public Class CheckTests
         Assert.Empty(QB("Check"))
         Assert.Null(FT(DataFile, "CheckVendor", "VenderID", "21").Attribute("QBListID"))
         Assert.Throws(Of InvalidOperationException)(Function() FT(DataFile, "Account", "Accounts", "Towing Expense"))
+    End Sub
+
+    <Fact>
+    Public Sub CheckWithoutADateIsNotExportedAndTheLogSaysWhy()
+        Dim frm As frmCheckList = Open("1904")
+        Tick(frm.dgChkList, "selectone", "CheckID", 316)
+        Ui.Answer(Of frmAccountMapping)(Sub(f)
+                                            f.cmbQBAcctName.SelectedValue = "6-1700000000"
+                                            f.btnMap.PerformClick()
+                                        End Sub)
+        Ui.Answer(Of frmVendorMapping)(Sub(f) f.btnAdd.PerformClick())
+        Ui.MessageAnswer = DialogResult.No
+        Ui.Run(Sub() frm.btnExportToQB.PerformClick())
+
+        Assert.StartsWith("There were some errors", Ui.Messages.Single())
+        Assert.Empty(QB("Check"))
+        Assert.Contains("While Adding Check Detail " & General.NewLineWithTab() & "Conversion from type 'DBNull' to type 'Date'", File.ReadAllText(General.LogFileName))
     End Sub
 
     <Fact>

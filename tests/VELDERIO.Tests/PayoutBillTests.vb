@@ -3,8 +3,8 @@ Imports System.Xml.Linq
 Public Class PayoutBillTests
     Inherits Harness
 
-    Private Shared Function Open() As frmBillList
-        Login("1")
+    Private Shared Function Open(Optional ByVal company As String = "1") As frmBillList
+        Login(company)
         Dim frm As New frmBillList
         Ui.Run(Sub() frm.Show())
         Return frm
@@ -103,6 +103,22 @@ Public Class PayoutBillTests
         Assert.Equal({"1A2B-1765000605", "1A2B-1765000615", "0"}, {CStr(row.Attribute("QBTxnID")), CStr(row.Attribute("QBPayTxnID")), CStr(row.Attribute("Changed"))})
         Assert.Equal({601, 602}, Listed(frm.dgInv, "PayoutID"))
         Assert.Empty(QB("Bill"))
+    End Sub
+
+    <Fact>
+    Public Sub PaidBillWithoutCheckNumberGetsItsPaymentWithAnEmptyReference()
+        Dim frm As frmBillList = Open("1400")
+        frm.cmbAcc.SelectedValue = "7-1700000000"
+        frm.cmbBankAcct.SelectedValue = "5-1700000000"
+        Tick(frm.dgInv, "Sel", "PayoutID", 613)
+        Ui.Answer(Of frmVendorMapping)(Sub(f) f.btnAdd.PerformClick())
+        Ui.Run(Sub() frm.btnExportToQB.PerformClick())
+
+        Assert.Equal("Bills exported successfully.", Ui.Messages.Single())
+        Dim payment As XElement = QB("BillPaymentCheck").Single()
+        Assert.Equal("", CStr(payment.Element("RefNumber")))
+        Dim row As XElement = FT(DataFile, "Payout", "PayoutID", "613", "1400")
+        Assert.Equal({CStr(QBTxn("Bill", "613").Element("TxnID")), CStr(payment.Element("TxnID"))}, {CStr(row.Attribute("QBTxnID")), CStr(row.Attribute("QBPayTxnID"))})
     End Sub
 
     <Fact>
