@@ -164,7 +164,7 @@ Public Class InvoiceTests
         Global.VELDERIO.My.Settings.AutoRefreshInvoiceList = True
         frm = OpenInvoices("1")
         Assert.False(frm.gbInvoice.Visible)
-        Assert.Equal(7, Listed(frm).Count)
+        Assert.Equal(8, Listed(frm).Count)
     End Sub
 
     <Fact>
@@ -245,5 +245,59 @@ Public Class InvoiceTests
         Assert.Equal("1B-1700000000", QBCompany().Elements("Invoice").Single().Element("ClassRef").Element("ListID").Value)
         Assert.Equal("1B-1700000000", CStr(FileTrac("ClassCode", "ClassCode", "SC").Attribute("QBListID")))
         Assert.Contains("User has cancelled to add class code 'SC'", File.ReadAllText(General.LogFileName))
+    End Sub
+
+    ''' <summary>Exports the ticked invoices listed since November, Harbor Mutual being in QuickBooks
+    ''' and each new item put on the first income account; with inQB, invoice 7 (109) is in
+    ''' QuickBooks already. Returns the items asked for.</summary>
+    Private Function ExportHarbor(ByVal inQB As Boolean, ByVal ParamArray numbers() As String) As List(Of String)
+        AddToQBCompany(<Customer><ListID>80000001-1765000001</ListID><EditSequence>5</EditSequence><Name>Harbor Mutual</Name><FullName>Harbor Mutual</FullName><IsActive>true</IsActive></Customer>)
+        If inQB Then AddToQBCompany(<Invoice><TxnID>1A2B-1765000109</TxnID><EditSequence>6</EditSequence><CustomerRef><ListID>80000001-1765000001</ListID><FullName>Harbor Mutual</FullName></CustomerRef><RefNumber>260007</RefNumber>
+                                        <InvoiceLineRet><TxnLineID>9-1</TxnLineID><ItemRef><ListID>13-1700000000</ListID><FullName>Adjusting</FullName></ItemRef><Quantity>1</Quantity><Rate>150</Rate></InvoiceLineRet></Invoice>)
+        Dim frm As frmMain = OpenInvoices("1")
+        frm.dtpFrom.Value = #11/1/2026#
+        Ui.Run(Sub() frm.btnShowInvoices.PerformClick())
+        Tick(frm, numbers)
+        Dim items As New List(Of String)
+        Ui.Answer(Of frmServiceItem)(Sub(f)
+                                         items.Add(f.txtItemName.Text)
+                                         f.cmbQBAccount.SelectedIndex = 0
+                                         f.btnAdd.PerformClick()
+                                     End Sub)
+        Ui.Run(Sub() frm.btnExportToQB.PerformClick())
+        Return items
+    End Function
+
+    <Theory, InlineData(False), InlineData(True)>
+    Public Sub LineWithoutDescriptionGetsItsNewItemAddedAndTheInvoiceAddedOrModified(ByVal inQB As Boolean)
+        Assert.Equal({"Re-inspection"}, ExportHarbor(inQB, "7"))
+        Assert.Equal({"Invoices exported successfully."}, Ui.Messages.ToArray)
+        Dim inv As XElement = QBCompany().Elements("Invoice").Single()
+        Assert.Equal(inQB, inv.Element("TxnID").Value = "1A2B-1765000109")
+        Assert.Equal({"Re-inspection"}, inv.Elements("InvoiceLineRet").Select(Function(l) l.Element("ItemRef").Element("FullName").Value))
+    End Sub
+
+    <Theory, InlineData(False), InlineData(True)>
+    Public Sub ClassCodeModeTwoStopsAnInvoiceNumberShorterThanTheCodeRatherThanExportItWithTheClassBefore(ByVal inQB As Boolean)
+        Global.VELDERIO.My.Settings.UseFileCodeAsClassCodeNew = 2
+        ExportHarbor(inQB, "HM-26-0950", "7")
+        Assert.StartsWith("While exporting invoice: 7...", Ui.Messages.First())
+        Dim qb As XElement = QBCompany()
+        Assert.Equal("80000032-1765000001", qb.Elements("Invoice").Single(Function(i) i.Element("RefNumber").Value = "260950").Element("ClassRef").Element("ListID").Value)
+        ' Invoice 7 is neither added nor modified, so it has no class, least of all the one before.
+        Assert.Equal(If(inQB, {"6 "}, New String() {}), qb.Elements("Invoice").Where(Function(i) i.Element("RefNumber").Value = "260007").Select(Function(i) i.Element("EditSequence").Value & " " & CStr(i.Element("ClassRef")?.Element("ListID"))))
+        Assert.Equal("1", CStr(FileTrac("Invoice", "InvoiceID", "109").Attribute("Changed")))
+        Assert.Contains("Failed to export invoice '7'.", File.ReadAllText(General.LogFileName))
+    End Sub
+
+    <Fact>
+    Public Sub CustomerJobIsAddedUnderTheInvoiceCustomerPastATopLevelCustomerOfTheSameName()
+        Global.VELDERIO.My.Settings.UseCustomerJob = True
+        AddToQBCompany(<Customer><ListID>40-1700000000</ListID><EditSequence>1</EditSequence><Name>HM-26-0950</Name><FullName>HM-26-0950</FullName><IsActive>true</IsActive></Customer>)
+        ExportHarbor(False, "HM-26-0950")
+        Assert.Equal({"Invoices exported successfully."}, Ui.Messages.ToArray)
+        Dim qb As XElement = QBCompany()
+        Dim job As XElement = qb.Elements("Customer").Single(Function(c) c.Element("FullName").Value = "Harbor Mutual:HM-26-0950")
+        Assert.Equal(job.Element("ListID").Value, qb.Elements("Invoice").Single().Element("CustomerRef").Element("ListID").Value)
     End Sub
 End Class
