@@ -165,7 +165,10 @@ Partial Public Class clsQuickBooks
 			Catch ex As Exception
 				' Class errors stop the export only in mode 2.
 				MessageBox.Show("While exporting invoice: " & InvoiceRow("InvoiceNumber") & "..." & General.NewLineWithTab() & ex.Message, "AddInvoice")
-				If My.Settings.UseFileCodeAsClassCodeNew = 2 Then Return False
+				If My.Settings.UseFileCodeAsClassCodeNew = 2 Then
+					RaiseEvent Errors("While exporting invoice: " & InvoiceRow("InvoiceNumber") & "..." & General.NewLineWithTab() & ex.Message, "AddInvoice")
+					Return False
+				End If
 			End Try
 
 			' First pass over the lines checks every item name and creates missing items before

@@ -181,7 +181,10 @@ Partial Public Class clsQuickBooks
                 ' Class errors are shown to the user. They stop the export only in mode 2, which
                 ' needs the class ListID.
                 MessageBox.Show("While exporting invoice: " & InvoiceRow("InvoiceNumber") & "..." & General.NewLineWithTab() & ex.Message, "UpdateInvoice")
-                If My.Settings.UseFileCodeAsClassCodeNew = 2 Then Return retVal
+                If My.Settings.UseFileCodeAsClassCodeNew = 2 Then
+                    RaiseEvent Errors("While exporting invoice: " & InvoiceRow("InvoiceNumber") & "..." & General.NewLineWithTab() & ex.Message, "UpdateInvoice")
+                    Return retVal
+                End If
             End Try
 
             ' This first pass makes sure every service item exists before any request is built. A

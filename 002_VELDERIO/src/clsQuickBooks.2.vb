@@ -213,7 +213,10 @@ HandleClassMapping:
             Catch ex As Exception
                 ' Class-mapping errors are shown. They stop the invoice export only in mode 2.
                 MessageBox.Show("While exporting invoice: " & InvoiceRow("InvoiceNumber") & "..." & General.NewLineWithTab() & ex.Message, "AddInvoice")
-                If My.Settings.UseFileCodeAsClassCodeNew = 2 Then Return False
+                If My.Settings.UseFileCodeAsClassCodeNew = 2 Then
+                    RaiseEvent Errors("While exporting invoice: " & InvoiceRow("InvoiceNumber") & "..." & General.NewLineWithTab() & ex.Message, "AddInvoice")
+                    Return False
+                End If
             End Try
 
             '--------------------------------------------------------------------------------------------------------------

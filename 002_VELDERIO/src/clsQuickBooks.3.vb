@@ -187,7 +187,10 @@ Partial Public Class clsQuickBooks
                 End If
             Catch Exp As Exception
                 MessageBox.Show("While exporting invoice: " & InvoiceRow("InvoiceNumber") & "..." & General.NewLineWithTab() & Exp.Message, "UpdateInvoice")
-                If My.Settings.UseFileCodeAsClassCodeNew = 2 Then Return False
+                If My.Settings.UseFileCodeAsClassCodeNew = 2 Then
+                    RaiseEvent Errors("While exporting invoice: " & InvoiceRow("InvoiceNumber") & "..." & General.NewLineWithTab() & Exp.Message, "UpdateInvoice")
+                    Return False
+                End If
             End Try
 
             ' This first pass checks every line and creates missing items before any request is

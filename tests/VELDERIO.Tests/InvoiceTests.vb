@@ -282,6 +282,7 @@ Public Class InvoiceTests
         Global.VELDERIO.My.Settings.UseFileCodeAsClassCodeNew = 2
         ExportHarbor(inQB, "HM-26-0950", "7")
         Assert.StartsWith("While exporting invoice: 7...", Ui.Messages.First())
+        Assert.StartsWith("There were some errors", Ui.Messages.Last())
         Dim qb As XElement = QBCompany()
         Assert.Equal("80000032-1765000001", qb.Elements("Invoice").Single(Function(i) i.Element("RefNumber").Value = "260950").Element("ClassRef").Element("ListID").Value)
         ' Invoice 7 is neither added nor modified, so it has no class, least of all the one before.
