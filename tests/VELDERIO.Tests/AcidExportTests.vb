@@ -183,6 +183,32 @@ Public Class AcidExportTests
         Assert.Equal(pay.Element("TxnID").Value, CStr(FileTrac("Payment", "PayID", 505).Attribute("QBTxnID")))
     End Sub
 
+    <Theory, InlineData("11858", 1181, "265101"), InlineData("11858", 1182, "264820"), InlineData("17024", 1701, ""), InlineData("17024", 1702, "")>
+    Public Sub AcidInvoiceWithoutClaimFileIDOrLineDescriptionsIsExported(ByVal company As String, ByVal id As Integer, ByVal refNumber As String)
+        EditFileTrac(Sub(data) data.Elements().Where(Function(e) CStr(e.Attribute("InvoiceID")) = id.ToString).Attributes().Where(Function(a) a.Name = "ClaimFileID" OrElse a.Name = "invLineDescription").Remove())
+        InQuickBooks(ExportedBefore("1A2B-1765001182"), ExportedBefore("1A2B-1765001702"))
+        Export(Open(company), Nothing, id)
+
+        Assert.Equal("Invoices exported successfully.", Ui.Messages.Single())
+        Assert.Equal(refNumber, QBInvoice(CStr(FileTrac("Invoice", "InvoiceID", id).Attribute("QBTxnID"))).Element("RefNumber").Value)
+    End Sub
+
+    <Theory, InlineData(True), InlineData(False)>
+    Public Sub Acid11858ClassMode2SkipsAnInvoiceNumberShorterThanTheClassCode(ByVal update As Boolean)
+        Global.VELDERIO.My.Settings("UseFileCodeAsClassCodeNew") = 2
+        ' 1182 is exported after 1181 has taken class CV: updated, or added when it has no TxnID.
+        EditFileTrac(Sub(data)
+                         Dim inv As XElement = data.Elements("Invoice").Single(Function(e) CStr(e.Attribute("InvoiceID")) = "1182")
+                         inv.SetAttributeValue("InvoiceNumber", "C")
+                         If Not update Then inv.SetAttributeValue("QBTxnID", Nothing)
+                     End Sub)
+        InQuickBooks(ExportedBefore("1A2B-1765001182"))
+        Export(Open("11858"), Nothing, 1181, 1182)
+
+        Assert.StartsWith("While exporting invoice: C...", Ui.Messages.First())
+        Assert.Equal({"OLD", "265101 CV"}, QB("Invoice").Select(Function(i) (i.Element("RefNumber").Value & " " & i.Element("ClassRef")?.Element("FullName").Value).Trim))
+    End Sub
+
     <Fact>
     Public Sub QboeDeletesAnInvoiceExportedBeforeAndItsPaymentsAndAddsThemAgain()
         Global.VELDERIO.My.Settings("QBEdition") = "QBOE"

@@ -1,6 +1,7 @@
 Imports System.Net
 Imports System.Net.Sockets
 Imports System.Reflection
+Imports System.Xml.Linq
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
@@ -15,25 +16,40 @@ Public MustInherit Class Harness
     Protected Shared ReadOnly Root As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", ".."))
     Protected ReadOnly DataFile As String
     Private ReadOnly work As String
-    Private ReadOnly service As Process
+    Private service As Process
 
     Protected Sub New()
         work = Path.Combine(Path.GetTempPath(), "velderio-" & Guid.NewGuid().ToString("N"))
-        Dim bin As String = Path.Combine(Root, "stubs", "VELDERIOService", "bin", "Debug", "net48")
         Directory.CreateDirectory(Path.Combine(work, "downloads"))
         DataFile = Path.Combine(work, "VELDERIOData.xml")
         File.Copy(Path.Combine(Root, "stubs", "VELDERIOService", "VELDERIOData.xml"), DataFile)
         File.Copy(Path.Combine(Root, "stubs", "QBFC7Lib", "QBCompany.xml"), Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "QBCompany.xml"), True)
 
-        Dim port As Integer = FreePort()
-        service = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(bin, "VELDERIOService.exe") & """ " & port & " """ & DataFile & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        service.StandardOutput.ReadLine()
-
         For Each setting As Global.System.Configuration.SettingsProperty In Global.VELDERIO.My.Settings.Properties
             Global.VELDERIO.My.Settings(setting.Name) = ComponentModel.TypeDescriptor.GetConverter(setting.PropertyType).ConvertFromInvariantString(CStr(setting.DefaultValue))
         Next
-        Global.VELDERIO.My.Settings("WebServiceURL") = "http://127.0.0.1:" & port & "/VELDERIOService.asmx"
+        StartFileTrac()
         If Directory.Exists(General.LogFolder) Then Directory.Delete(General.LogFolder, True)
+    End Sub
+
+    Private Sub StartFileTrac()
+        Dim port As Integer = FreePort()
+        service = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(Root, "stubs", "VELDERIOService", "bin", "Debug", "net48", "VELDERIOService.exe") & """ " & port & " """ & DataFile & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        service.StandardOutput.ReadLine()
+        Global.VELDERIO.My.Settings("WebServiceURL") = "http://127.0.0.1:" & port & "/VELDERIOService.asmx"
+    End Sub
+
+    ''' <summary>
+    ''' Changes rows of the FileTrac stand-in's data file. The stand-in reads the file only when it
+    ''' starts, so it is started again on the changed file.
+    ''' </summary>
+    Protected Sub EditFileTrac(ByVal edit As Action(Of XElement))
+        service.Kill()
+        service.WaitForExit()
+        Dim doc As XDocument = XDocument.Load(DataFile)
+        edit(doc.Root)
+        doc.Save(DataFile)
+        StartFileTrac()
     End Sub
 
     Private Shared Function FreePort() As Integer
