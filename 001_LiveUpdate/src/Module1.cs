@@ -11,25 +11,24 @@ namespace LiveUpdate
         [STAThread]
         public static void Main(string[] args)
         {
-            string appPathTemp = "";
+            string packageFilePath = string.Empty;
             string AppPath = string.Empty;
 
-            appPathTemp = string.Empty;
             try
             {
 
-                appPathTemp = args[0];
+                packageFilePath = args[0];
                 AppPath = args[1];
 
-                if (!string.IsNullOrEmpty(appPathTemp) && !string.IsNullOrEmpty(AppPath))
+                if (!string.IsNullOrEmpty(packageFilePath) && !string.IsNullOrEmpty(AppPath))
                 {
                     Console.WriteLine("Please wait! Start updating QB Export utility...");
                     Thread.Sleep(3000);
 
-                    if (File.Exists(appPathTemp))
+                    if (File.Exists(packageFilePath))
                     {
 
-                        UnZipFile(appPathTemp, true);
+                        UnZipFile(packageFilePath, true);
                         Console.WriteLine("QB Export utility updated successfully...");
                         Thread.Sleep(2000);
                         Console.WriteLine("Starting QB Export utility...");
@@ -44,37 +43,21 @@ namespace LiveUpdate
         }
         public static bool UnZipFile(string pZipFilePath, bool deleteZipFile = false)
         {
-            bool functionReturnValue = false;
-            FastZip fz = null;
+            FastZip fz = new FastZip();
+            //extracted the zip file to the location where zip file is exist. C:\Vault\Install\Apoointment.zip  zip file will be extract C:\Vault\Install\
+            fz.ExtractZip(pZipFilePath, Path.GetDirectoryName(pZipFilePath), "");
 
-            try
+            if (deleteZipFile)
             {
-                fz = new FastZip();
-                //extracted the zip file to the location where zip file is exist. C:\Vault\Install\Apoointment.zip  zip file will be extract C:\Vault\Install\
-                fz.ExtractZip(pZipFilePath, Path.GetDirectoryName(pZipFilePath), "");
-                fz = null;
-
-                if (deleteZipFile == true)
+                try
                 {
-                    try
-                    {
-                        File.Delete(pZipFilePath);
-                    }
-                    catch (Exception ex1)
-                    {
-                    }
+                    File.Delete(pZipFilePath);
                 }
-                return functionReturnValue;
+                catch (Exception)
+                {
+                }
             }
-            catch (Exception ex)
-            {
-                throw;
-            }
-            finally
-            {
-                fz = null;
-                functionReturnValue = false;
-            }
+            return false;
         }
 
     }
