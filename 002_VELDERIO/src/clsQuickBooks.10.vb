@@ -385,7 +385,7 @@ Partial Public Class clsQuickBooks
 			responseMsgSet = sessMgr.DoRequests(MsgRq)
 			' Only one request is in the set, so the last response is the invoice response.
 			Response = responseMsgSet.ResponseList.GetAt(responseMsgSet.ResponseList.Count - 1)
-			If Response.StatusCode = 0 Then
+			If Response.StatusCode = ENQBStatusCode.qbsOK Then
 				InvoiceRet = CType(Response.Detail, IInvoiceRet)
 				If Not InvoiceRet Is Nothing Then
 					msInvTxnID = InvoiceRet.TxnID.GetValue()

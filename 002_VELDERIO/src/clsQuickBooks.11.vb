@@ -413,7 +413,7 @@ Partial Public Class clsQuickBooks
             ' Only one request was appended, so the last response is the one for this invoice.
             Response = responseMsgSet.ResponseList.GetAt(responseMsgSet.ResponseList.Count - 1)
 
-            If Response.StatusCode = 0 Then
+            If Response.StatusCode = QBFC7Lib.ENQBStatusCode.qbsOK Then
 
                 InvoiceRetrunVal = Response.Detail
                 If Not InvoiceRetrunVal Is Nothing Then
@@ -518,7 +518,7 @@ Partial Public Class clsQuickBooks
                     responseMsgSet = sessMgr.DoRequests(MsgRq)
                     Response = responseMsgSet.ResponseList.GetAt(responseMsgSet.ResponseList.Count - 1)
 
-                    If Response.StatusCode = 0 Then
+                    If Response.StatusCode = QBFC7Lib.ENQBStatusCode.qbsOK Then
 
                         retVal = True
                         ReceivePaymentRet = Response.Detail

@@ -72,7 +72,7 @@ Partial Public Class clsQuickBooks
                 'Set the response list to loop through based on the response from QuickBooks
                 Response = responseMsgSet.ResponseList.GetAt(responseMsgSet.ResponseList.Count - 1)
 
-                If Response.StatusCode = 0 Then
+                If Response.StatusCode = ENQBStatusCode.qbsOK Then
                     bRetValue = True
                     Dim InvPayTxnRet As IReceivePaymentRet = Response.Detail
                     sInvPayTxnID = InvPayTxnRet.TxnID.GetValue()
@@ -173,7 +173,7 @@ Partial Public Class clsQuickBooks
 
                             ' Status 3120 counts as success here, so the loop goes on to the next
                             ' payment.
-                            If Response.StatusCode = 0 Then
+                            If Response.StatusCode = ENQBStatusCode.qbsOK Then
                                 bRetValue = True
                             ElseIf (Response.StatusCode = 3120) Then
                                 bRetValue = True
@@ -236,7 +236,7 @@ Partial Public Class clsQuickBooks
                 'Set the response list to loop through based on the response from QuickBooks
                 Response = responseMsgSet.ResponseList.GetAt(responseMsgSet.ResponseList.Count - 1)
 
-                If Response.StatusCode = 0 Then
+                If Response.StatusCode = ENQBStatusCode.qbsOK Then
                     bRetValue = True
                 ElseIf (Response.StatusCode = 3120) Then
                     bRetValue = True
@@ -303,7 +303,7 @@ Partial Public Class clsQuickBooks
         'Set the response list to loop through based on the response from QuickBooks
         Response = responseMsgSet.ResponseList.GetAt(responseMsgSet.ResponseList.Count - 1)
 
-        If Response.StatusCode = 0 Then
+        If Response.StatusCode = ENQBStatusCode.qbsOK Then
             ReceivePaymentRetList = Response.Detail
 
             If Not (ReceivePaymentRetList Is Nothing) Then
@@ -408,7 +408,7 @@ Partial Public Class clsQuickBooks
 
             End If
 
-        ElseIf (Response.StatusCode = 1) Then
+        ElseIf (Response.StatusCode = ENQBStatusCode.qbsNotFound) Then
 
             ' Status 1 means not found. It raises no error, so the caller can add the payment
             ' instead.
@@ -482,7 +482,7 @@ Partial Public Class clsQuickBooks
                 'Set the response list to loop through based on the response from QuickBooks
                 Response = responseMsgSet.ResponseList.GetAt(responseMsgSet.ResponseList.Count - 1)
 
-                If Response.StatusCode = 0 Then
+                If Response.StatusCode = ENQBStatusCode.qbsOK Then
                     bRetValue = True
                     Dim InvPayTxnRet As IReceivePaymentRet = Response.Detail
                     sPayTxnID = InvPayTxnRet.TxnID.GetValue()

@@ -38,7 +38,7 @@ Partial Public Class clsQuickBooks
         Response = responseMsgSet.ResponseList.GetAt(responseMsgSet.ResponseList.Count - 1)
 
         ' the request could return several customers whose names start with the given name
-        If Response.StatusCode = 0 Then
+        If Response.StatusCode = ENQBStatusCode.qbsOK Then
             isCustFound = False
             Dim CustRet As ICustomerRetList
             CustRet = Response.Detail
@@ -51,7 +51,7 @@ Partial Public Class clsQuickBooks
                     End If
                 Next
             End If
-        ElseIf Response.StatusCode = 1 Then
+        ElseIf Response.StatusCode = ENQBStatusCode.qbsNotFound Then
             ' Status code = 1, means that no Customer was returned (i.e., there are no Customers
             ' in QuickBooks).
             isCustFound = False
@@ -95,7 +95,7 @@ Partial Public Class clsQuickBooks
 
         ' Unlike the name overload, this one stays silent for WARN-severity status codes. It still
         ' returns False for them.
-        If Response.StatusCode = 0 Then
+        If Response.StatusCode = ENQBStatusCode.qbsOK Then
             isCustFound = False
             Dim CustRet As ICustomerRetList
             CustRet = Response.Detail
@@ -110,7 +110,7 @@ Partial Public Class clsQuickBooks
                     End If
                 Next
             End If
-        ElseIf Response.StatusCode = 1 Then
+        ElseIf Response.StatusCode = ENQBStatusCode.qbsNotFound Then
             ' Status code = 1, means that no Customer was returned (i.e., there are no Customers
             ' in QuickBooks).
             isCustFound = False
@@ -211,7 +211,7 @@ Partial Public Class clsQuickBooks
 
             Response = responseMsgSet.ResponseList.GetAt(responseMsgSet.ResponseList.Count - 1)
 
-            If Response.StatusCode = 0 Then
+            If Response.StatusCode = ENQBStatusCode.qbsOK Then
                 Dim qbCustomerRet As ICustomerRet
                 qbCustomerRet = Response.Detail
                 ' A success status with no record returns False without raising Errors.
@@ -266,7 +266,7 @@ Partial Public Class clsQuickBooks
 
             Response = responseMsgSet.ResponseList.GetAt(responseMsgSet.ResponseList.Count - 1)
             'If no problem found...
-            If Response.StatusCode = 0 Then
+            If Response.StatusCode = ENQBStatusCode.qbsOK Then
 
                 'Temporary object for response list
                 Dim customerRetList As ICustomerRetList
@@ -348,7 +348,7 @@ Partial Public Class clsQuickBooks
 
             Response = responseMsgSet.ResponseList.GetAt(responseMsgSet.ResponseList.Count - 1)
             'If no problem found...
-            If Response.StatusCode = 0 Then
+            If Response.StatusCode = ENQBStatusCode.qbsOK Then
 
                 'Temporary object for response list
                 Dim customerRetList As IClassRetList
@@ -436,7 +436,7 @@ Partial Public Class clsQuickBooks
         Response = responseMsgSet.ResponseList.GetAt(responseMsgSet.ResponseList.Count - 1)
 
         ' the request could return several customers whose names contain the job name
-        If Response.StatusCode = 0 Then
+        If Response.StatusCode = ENQBStatusCode.qbsOK Then
             bJobFound = False
             Dim CustRet As ICustomerRetList
             CustRet = Response.Detail
@@ -453,7 +453,7 @@ Partial Public Class clsQuickBooks
                     End If
                 Next
             End If
-        ElseIf Response.StatusCode = 1 Then
+        ElseIf Response.StatusCode = ENQBStatusCode.qbsNotFound Then
             ' Status code = 1, means that no Customer was returned (i.e., there are no Customers
             ' in QuickBooks).
             bJobFound = False
@@ -556,7 +556,7 @@ Partial Public Class clsQuickBooks
 
             Response = responseMsgSet.ResponseList.GetAt(responseMsgSet.ResponseList.Count - 1)
 
-            If Response.StatusCode = 0 Then
+            If Response.StatusCode = ENQBStatusCode.qbsOK Then
                 Dim qbJobRet As ICustomerRet
                 qbJobRet = Response.Detail
                 If qbJobRet Is Nothing Then
@@ -618,7 +618,7 @@ Partial Public Class clsQuickBooks
         Response = responseMsgSet.ResponseList.GetAt(responseMsgSet.ResponseList.Count - 1)
 
         'If no problem found...
-        If Response.StatusCode = 0 Then
+        If Response.StatusCode = ENQBStatusCode.qbsOK Then
 
             bReturn = False
 
@@ -634,7 +634,7 @@ Partial Public Class clsQuickBooks
                     End If
                 Next
             End If
-        ElseIf Response.StatusCode = 1 Then
+        ElseIf Response.StatusCode = ENQBStatusCode.qbsNotFound Then
             ' Status code = 1, means that no service item was returned.
             bReturn = False
         Else
@@ -685,7 +685,7 @@ Partial Public Class clsQuickBooks
         Response = responseMsgSet.ResponseList.GetAt(responseMsgSet.ResponseList.Count - 1)
 
         'If no problem found...
-        If Response.StatusCode = 0 Then
+        If Response.StatusCode = ENQBStatusCode.qbsOK Then
 
             bItemFound = False
 
@@ -701,7 +701,7 @@ Partial Public Class clsQuickBooks
                     End If
                 Next
             End If
-        ElseIf Response.StatusCode = 1 Then
+        ElseIf Response.StatusCode = ENQBStatusCode.qbsNotFound Then
             ' Status code = 1, means that no service item was returned.
             bItemFound = False
         Else

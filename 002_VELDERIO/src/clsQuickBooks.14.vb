@@ -63,7 +63,7 @@ Partial Public Class clsQuickBooks
         ' Status 0 means the query succeeded. Status 1 is treated as a plain not-found and raises
         ' no event. Any other status raises Errors, but the method still returns False, so callers
         ' can tell an error from a miss only through the event.
-        If Response.StatusCode = 0 Then
+        If Response.StatusCode = ENQBStatusCode.qbsOK Then
             isItemExist = False
             ORItemRetList = Response.Detail
             If Not ORItemRetList Is Nothing Then
@@ -210,7 +210,7 @@ Partial Public Class clsQuickBooks
 
                 Next index
             End If
-        ElseIf Response.StatusCode = 1 Then
+        ElseIf Response.StatusCode = ENQBStatusCode.qbsNotFound Then
             isItemExist = False
         Else
             RaiseEvent Errors("While finding service item '" & Name & "'..." & General.NewLineWithTab() & Response.StatusMessage, "IsItemFound")
@@ -274,7 +274,7 @@ Partial Public Class clsQuickBooks
 
             ' A failed add and a thrown exception both end up as an Errors event and a False
             ' result. No exception leaves this method.
-            If Response.StatusCode = 0 Then
+            If Response.StatusCode = ENQBStatusCode.qbsOK Then
                 ItemServiceRet = Response.Detail
                 msItemTxnID = ItemServiceRet.ListID.GetValue()
                 ' A successful add is written both to the log event and to the report file.
@@ -324,7 +324,7 @@ Partial Public Class clsQuickBooks
                 Response = ResponseList.GetAt(ResponseList.Count() - 1)
 
                 If Not Response Is Nothing Then
-                    If Not Response.StatusCode = "0" AndAlso Not Response.StatusCode = "1" Then
+                    If Not Response.StatusCode = ENQBStatusCode.qbsOK AndAlso Not Response.StatusCode = ENQBStatusCode.qbsNotFound Then
                         MessageBox.Show("FillServiceItemListAccountList unexpexcted Error - " & vbCrLf & Response.StatusMessage, "QuickBooks")
                         RaiseEvent Errors(Response.StatusMessage, "FillServiceItemListAccountList")
                         Exit Sub
@@ -415,7 +415,7 @@ Partial Public Class clsQuickBooks
                 Response = ResponseList.GetAt(ResponseList.Count() - 1)
 
                 If Not Response Is Nothing Then
-                    If Not Response.StatusCode = "0" AndAlso Not Response.StatusCode = "1" Then
+                    If Not Response.StatusCode = ENQBStatusCode.qbsOK AndAlso Not Response.StatusCode = ENQBStatusCode.qbsNotFound Then
                         MessageBox.Show("FillIncomeAccountList unexpexcted Error - " & vbCrLf & Response.StatusMessage, "QuickBooks")
                         RaiseEvent Errors(Response.StatusMessage, "FillIncomeAccountList")
                         Exit Sub
@@ -496,7 +496,7 @@ Partial Public Class clsQuickBooks
         responseMsgSet = sessMgr.DoRequests(MsgRq)
         Response = responseMsgSet.ResponseList.GetAt(responseMsgSet.ResponseList.Count - 1)
 
-        If Response.StatusCode = 0 Then
+        If Response.StatusCode = ENQBStatusCode.qbsOK Then
             isClassExist = False
             ClassRetList = Response.Detail
             If Not ClassRetList Is Nothing Then
@@ -508,7 +508,7 @@ Partial Public Class clsQuickBooks
                     End If
                 Next intCount
             End If
-        ElseIf Response.StatusCode = 1 Then
+        ElseIf Response.StatusCode = ENQBStatusCode.qbsNotFound Then
             isClassExist = False
         Else
             RaiseEvent Errors("While finding class '" & Name & "'..." & General.NewLineWithTab() & Response.StatusMessage, "IsClassFound")
@@ -533,7 +533,7 @@ Partial Public Class clsQuickBooks
             responseMsgSet = sessMgr.DoRequests(MsgRq)
             Response = responseMsgSet.ResponseList.GetAt(responseMsgSet.ResponseList.Count - 1)
 
-            If Response.StatusCode = 0 Then
+            If Response.StatusCode = ENQBStatusCode.qbsOK Then
                 classRet = Response.Detail
                 ' On success, msClassListID holds the new class's ListID, the same field
                 ' IsClassFound fills.
@@ -578,7 +578,7 @@ Partial Public Class clsQuickBooks
 
         Response = responseMsgSet.ResponseList.GetAt(responseMsgSet.ResponseList.Count - 1)
 
-        If Response.StatusCode = 0 Then
+        If Response.StatusCode = ENQBStatusCode.qbsOK Then
             isRepFound = False
             SalesRepRetList = Response.Detail
             If Not SalesRepRetList Is Nothing Then
@@ -592,7 +592,7 @@ Partial Public Class clsQuickBooks
                     End If
                 Next intCount
             End If
-        ElseIf Response.StatusCode = 1 Then
+        ElseIf Response.StatusCode = ENQBStatusCode.qbsNotFound Then
             isRepFound = False
         Else
             RaiseEvent Errors("While finding Sales Rep. (Adjuster) '" & Name & "'..." & General.NewLineWithTab() & Response.StatusMessage, "IsSalesRepFound")
@@ -622,7 +622,7 @@ Partial Public Class clsQuickBooks
             Response = responseMsgSet.ResponseList.GetAt(responseMsgSet.ResponseList.Count - 1)
 
             ' With a status other than 0, the table is left untouched and no event is raised.
-            If Response.StatusCode = 0 Then
+            If Response.StatusCode = ENQBStatusCode.qbsOK Then
                 Dim VendorRetList As IVendorRetList
                 VendorRetList = Response.Detail
                 If Not VendorRetList Is Nothing Then
@@ -662,7 +662,7 @@ Partial Public Class clsQuickBooks
 
             Response = responseMsgSet.ResponseList.GetAt(responseMsgSet.ResponseList.Count - 1)
 
-            If Response.StatusCode = 0 Then
+            If Response.StatusCode = ENQBStatusCode.qbsOK Then
 
                 Dim AccountRetList As IAccountRetList
 

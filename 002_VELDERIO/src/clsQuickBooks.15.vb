@@ -112,7 +112,7 @@ Partial Public Class clsQuickBooks
             Response = responseList.GetAt(responseList.Count - 1)
             If Not Response Is Nothing Then
                 ' This should not happen as a general rule only. (Pl check the Parameters set for the query)
-                If Not (Response.StatusCode = "0") Then
+                If Not (Response.StatusCode = ENQBStatusCode.qbsOK) Then
                     MessageBox.Show("FillExpenseAccountList unexpexcted Error - " & ControlChars.NewLine & Response.StatusMessage, "QuickBooks")
                     RaiseEvent Errors(Response.StatusMessage, "FillExpenseAccountList")
                     Exit Sub

@@ -120,7 +120,7 @@ Partial Public Class clsQuickBooks
             ' Only one request was appended, so the last response is the bill's response.
             Response = responseMsgSet.ResponseList.GetAt(responseMsgSet.ResponseList.Count - 1)
 
-            If Response.StatusCode = 0 Then
+            If Response.StatusCode = QBFC7Lib.ENQBStatusCode.qbsOK Then
 
                 Dim oBillRet As QBFC7Lib.IBillRet
                 oBillRet = Response.Detail
@@ -183,7 +183,7 @@ Partial Public Class clsQuickBooks
 
                     Response = responseMsgSet.ResponseList.GetAt(responseMsgSet.ResponseList.Count - 1)
 
-                    If Response.StatusCode = 0 Then
+                    If Response.StatusCode = QBFC7Lib.ENQBStatusCode.qbsOK Then
                         Dim oPayBillRet As QBFC7Lib.IBillPaymentCheckRet
                         oPayBillRet = Response.Detail
 
@@ -277,7 +277,7 @@ Partial Public Class clsQuickBooks
 
             Response = responseMsgSet.ResponseList.GetAt(responseMsgSet.ResponseList.Count - 1)
 
-            If Response.StatusCode = 0 Then 'success
+            If Response.StatusCode = QBFC7Lib.ENQBStatusCode.qbsOK Then 'success
                 RaiseEvent WriteLog("Bill ID: " & ReportID & " deleted successfully.")
                 bDel = True
             ElseIf Response.StatusCode = 3120 Then
@@ -321,7 +321,7 @@ Partial Public Class clsQuickBooks
 
             Response = responseMsgSet.ResponseList.GetAt(responseMsgSet.ResponseList.Count - 1)
 
-            If Response.StatusCode = 0 Then 'success
+            If Response.StatusCode = QBFC7Lib.ENQBStatusCode.qbsOK Then 'success
                 RaiseEvent WriteLog("Payout Bill ID: " & ReportID & " deleted successfully.")
                 bDel = True
             ElseIf Response.StatusCode = 3120 Then
@@ -364,7 +364,7 @@ Partial Public Class clsQuickBooks
 
             Response = responseMsgSet.ResponseList.GetAt(responseMsgSet.ResponseList.Count - 1)
 
-            If Response.StatusCode = 0 Then 'success
+            If Response.StatusCode = QBFC7Lib.ENQBStatusCode.qbsOK Then 'success
                 RaiseEvent WriteLog("Bill Payment ID: " & ReportID & " deleted successfully.")
                 bDel = True
             ElseIf Response.StatusCode = 3120 Then
@@ -473,7 +473,7 @@ Partial Public Class clsQuickBooks
 
         Response = responseMsgSet.ResponseList.GetAt(responseMsgSet.ResponseList.Count - 1)
 
-        If Response.StatusCode = 0 Then
+        If Response.StatusCode = QBFC7Lib.ENQBStatusCode.qbsOK Then
             bFound = False
 
             Dim oShipMethodRetList As QBFC7Lib.IShipMethodRetList
@@ -488,7 +488,7 @@ Partial Public Class clsQuickBooks
                     End If
                 Next
             End If
-        ElseIf Response.StatusCode = 1 Then 'Not exists
+        ElseIf Response.StatusCode = QBFC7Lib.ENQBStatusCode.qbsNotFound Then 'Not exists
             bFound = False
         Else
             RaiseEvent Errors("While finding shipment method '" & Name & "'..." & General.NewLineWithTab & Response.StatusMessage, "IsShipViaExist")
@@ -528,7 +528,7 @@ Partial Public Class clsQuickBooks
 
             Response = responseMsgSet.ResponseList.GetAt(responseMsgSet.ResponseList.Count - 1)
 
-            If Response.StatusCode = 0 Then
+            If Response.StatusCode = QBFC7Lib.ENQBStatusCode.qbsOK Then
 
                 Dim oShipMethodRet As QBFC7Lib.IShipMethodRet
                 oShipMethodRet = Response.Detail

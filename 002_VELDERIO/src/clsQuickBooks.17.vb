@@ -187,7 +187,7 @@ Partial Public Class clsQuickBooks
         ' Only one request is appended after ClearRequests, so the last response is the payment
         ' method query's.
         Response = responseMsgSet.ResponseList.GetAt(responseMsgSet.ResponseList.Count - 1)
-        If Response.StatusCode = 0 Then
+        If Response.StatusCode = ENQBStatusCode.qbsOK Then
             paymentMethodRetList = Response.Detail
             If Not paymentMethodRetList Is Nothing Then
                 For j = 0 To paymentMethodRetList.Count - 1
@@ -197,7 +197,7 @@ Partial Public Class clsQuickBooks
                     End If
                 Next
             End If
-        ElseIf Response.StatusCode = 1 Then
+        ElseIf Response.StatusCode = ENQBStatusCode.qbsNotFound Then
             msPaymentMethodCheckID = Nothing
         Else
             RaiseEvent Errors("While finding invoice..." & General.NewLineWithTab & Response.StatusMessage, "IsInvoiceFound")
@@ -368,7 +368,7 @@ Partial Public Class clsQuickBooks
             salesTaxCodeQueryRq = MsgRq.AppendSalesTaxCodeQueryRq()
             responseMsgSet = sessMgr.DoRequests(MsgRq)
             Response = responseMsgSet.ResponseList.GetAt(responseMsgSet.ResponseList.Count - 1)
-            If Response.StatusCode = 0 Then
+            If Response.StatusCode = ENQBStatusCode.qbsOK Then
                 Dim salesTaxCodeRetList As ISalesTaxCodeRetList
                 salesTaxCodeRetList = Response.Detail
                 If Not salesTaxCodeRetList Is Nothing Then

@@ -400,7 +400,7 @@ HandleClassMapping:
             Response = responseMsgSet.ResponseList.GetAt(responseMsgSet.ResponseList.Count - 1)
 
             ' Status 0 means QuickBooks accepted the invoice.
-            If Response.StatusCode = 0 Then ' If the status code is 0, it means this request was processed successfully.
+            If Response.StatusCode = ENQBStatusCode.qbsOK Then ' If the status code is 0, it means this request was processed successfully.
                 Dim addRet As IInvoiceRet = Response.Detail
                 Dim sdetail As String
                 If Not addRet Is Nothing Then

@@ -375,7 +375,7 @@ Partial Public Class clsQuickBooks
             ' Only one request was appended, so the last response is the invoice response.
             Response = responseMsgSet.ResponseList.GetAt(responseMsgSet.ResponseList.Count - 1)
 
-            If Response.StatusCode = 0 Then
+            If Response.StatusCode = ENQBStatusCode.qbsOK Then
                 Dim InvoiceRet As QBFC7Lib.IInvoiceRet
                 InvoiceRet = Response.Detail
                 Dim sMsg As String
@@ -449,7 +449,7 @@ Partial Public Class clsQuickBooks
 
             ' Status 3120 (not found) is treated as success without a log line, so deleting an
             ' invoice that is already gone still returns True.
-            If Response.StatusCode = 0 Then
+            If Response.StatusCode = ENQBStatusCode.qbsOK Then
                 RaiseEvent WriteLog("Invoice: " & InvoiceNo & " deleted successfully.")
                 bRetVal = True
             ElseIf Response.StatusCode = 3120 Then

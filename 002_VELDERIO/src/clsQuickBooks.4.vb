@@ -256,7 +256,7 @@ Partial Public Class clsQuickBooks
             ' ClearRequests leaves only the invoice add in the set, so the last response is the
             ' invoice's. roeContinue only matters if more requests are appended.
             Response = responseMsgSet.ResponseList.GetAt(responseMsgSet.ResponseList.Count - 1)
-            If Response.StatusCode = 0 Then
+            If Response.StatusCode = ENQBStatusCode.qbsOK Then
                 invoiceRet = CType(Response.Detail, QBFC7Lib.IInvoiceRet)
 
                 Dim strNotificationAlert As String

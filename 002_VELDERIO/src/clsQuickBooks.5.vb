@@ -326,7 +326,7 @@ Partial Public Class clsQuickBooks
             responseMsgSet = sessMgr.DoRequests(MsgRq)
 
             Response = responseMsgSet.ResponseList.GetAt(responseMsgSet.ResponseList.Count - 1)
-            If Response.StatusCode = 0 Then
+            If Response.StatusCode = ENQBStatusCode.qbsOK Then
                 'Check the response list for the response code.
                 ' For any Status Code other than '0' the "Detail" element does not exist.
                 invRet = Response.Detail

@@ -383,7 +383,7 @@ Partial Public Class clsQuickBooks
                 refNumberValue = pmtRefNo
             End If
 
-            If Response.StatusCode = 0 Then
+            If Response.StatusCode = QBFC7Lib.ENQBStatusCode.qbsOK Then
                 invoiceRet = Response.Detail
                 If Not invoiceRet Is Nothing Then
                     msInvTxnID = invoiceRet.TxnID.GetValue

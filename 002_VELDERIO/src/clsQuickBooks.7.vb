@@ -381,7 +381,7 @@ Partial Public Class clsQuickBooks
             Response = responseMsgSet.ResponseList.GetAt(responseMsgSet.ResponseList.Count() - 1)
             ' Only status 0 counts as success, and only then is the invoice added to the exported
             ' list.
-            If Response.StatusCode = 0 Then
+            If Response.StatusCode = ENQBStatusCode.qbsOK Then
                 invRet = Response.Detail
                 If Not invRet Is Nothing Then
                     msInvTxnID = invRet.TxnID.GetValue

@@ -301,7 +301,7 @@ Partial Public Class clsQuickBooks
 
             '**************************Checking for status code in response*************************
 
-            If Response.StatusCode = 0 Then
+            If Response.StatusCode = QBFC7Lib.ENQBStatusCode.qbsOK Then
                 Dim CreditMemoRetList As QBFC7Lib.IInvoiceRet
 
                 CreditMemoRetList = Response.Detail

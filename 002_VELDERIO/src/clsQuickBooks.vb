@@ -327,7 +327,7 @@ Partial Public Class clsQuickBooks
         responseMsgSet = sessMgr.DoRequests(MsgRq)
         Response = responseMsgSet.ResponseList.GetAt(responseMsgSet.ResponseList.Count - 1)
 
-        If Response.StatusCode = 0 Then
+        If Response.StatusCode = ENQBStatusCode.qbsOK Then
             IsFound = False
 
             Dim invList As IInvoiceRetList = Response.Detail
@@ -342,7 +342,7 @@ Partial Public Class clsQuickBooks
                     End If
                 Next
             End If
-        ElseIf Response.StatusCode = 1 Then
+        ElseIf Response.StatusCode = ENQBStatusCode.qbsNotFound Then
             IsFound = False
         Else
             RaiseEvent Errors("While finding invoice..." & General.NewLineWithTab() & Response.StatusMessage, "IsInvoiceFound")
@@ -368,7 +368,7 @@ Partial Public Class clsQuickBooks
         InvoiceQueryRq.ORInvoiceQuery.TxnIDList.Add(QBTxnID)
         responseMsgSet = sessMgr.DoRequests(MsgRq)
         Response = responseMsgSet.ResponseList.GetAt(responseMsgSet.ResponseList.Count - 1)
-        If Response.StatusCode = 0 Then
+        If Response.StatusCode = ENQBStatusCode.qbsOK Then
             editSeq = Nothing
 
             Dim invList As IInvoiceRetList = Response.Detail
@@ -382,7 +382,7 @@ Partial Public Class clsQuickBooks
                     End If
                 Next
             End If
-        ElseIf Response.StatusCode = 1 Then
+        ElseIf Response.StatusCode = ENQBStatusCode.qbsNotFound Then
             editSeq = Nothing
         Else
             ' Statuses of severity WARN give Nothing without raising Errors, so they are not

@@ -203,7 +203,7 @@ Public Class clsQuickBooksOE
             responseMsgSet = sessMgr.DoRequests(MsgRq)
             ' Only one request is ever queued, so the last response is the one for this invoice.
             Response = responseMsgSet.ResponseList.GetAt(responseMsgSet.ResponseList.Count - 1)
-            If Response.StatusCode = 0 Then
+            If Response.StatusCode = ENQBStatusCode.qbsOK Then
                 Dim InvoiceRet As IInvoiceRet
                 InvoiceRet = Response.Detail
                 If InvoiceRet IsNot Nothing Then
@@ -255,7 +255,7 @@ Public Class clsQuickBooksOE
         'We send the request to QuickBooks 
         responseMsgSet = sessMgr.DoRequests(MsgRq)
         Response = responseMsgSet.ResponseList.GetAt(responseMsgSet.ResponseList.Count - 1)
-        If Response.StatusCode = 0 Then
+        If Response.StatusCode = ENQBStatusCode.qbsOK Then
             bExists = False
             Dim itemServiceRetList As IItemServiceRetList
             itemServiceRetList = Response.Detail
@@ -268,7 +268,7 @@ Public Class clsQuickBooksOE
                     End If
                 Next
             End If
-        ElseIf Response.StatusCode = 1 Then
+        ElseIf Response.StatusCode = ENQBStatusCode.qbsNotFound Then
             ' no item service object found
             bExists = False
         Else
@@ -312,7 +312,7 @@ Public Class clsQuickBooksOE
             'We send the request to QuickBooks 
             responseMsgSet = sessMgr.DoRequests(MsgRq)
             Response = responseMsgSet.ResponseList.GetAt(responseMsgSet.ResponseList.Count - 1)
-            If Response.StatusCode = 0 Then
+            If Response.StatusCode = ENQBStatusCode.qbsOK Then
                 ItemServiceRet = Response.Detail
                 ' A success status with no detail still returns False and leaves msItemTxnID
                 ' unchanged.
@@ -352,7 +352,7 @@ Public Class clsQuickBooksOE
         'We send the request to QuickBooks 
         responseMsgSet = sessMgr.DoRequests(MsgRq)
         Response = responseMsgSet.ResponseList.GetAt(responseMsgSet.ResponseList.Count - 1)
-        If Response.StatusCode = 0 Then
+        If Response.StatusCode = ENQBStatusCode.qbsOK Then
             bExists = False
             Dim classRetList As IClassRetList
             classRetList = Response.Detail
@@ -365,7 +365,7 @@ Public Class clsQuickBooksOE
                     End If
                 Next
             End If
-        ElseIf Response.StatusCode = 1 Then
+        ElseIf Response.StatusCode = ENQBStatusCode.qbsNotFound Then
             'No Class Object Found
             bExists = False
         Else
@@ -394,7 +394,7 @@ Public Class clsQuickBooksOE
         'We send the request to QuickBooks 
         responseMsgSet = sessMgr.DoRequests(MsgRq)
         Response = responseMsgSet.ResponseList.GetAt(responseMsgSet.ResponseList.Count - 1)
-        If Response.StatusCode = 0 Then
+        If Response.StatusCode = ENQBStatusCode.qbsOK Then
             bExists = False
             Dim customerRetList As ICustomerRetList
             customerRetList = Response.Detail
@@ -409,7 +409,7 @@ Public Class clsQuickBooksOE
                     End If
                 Next
             End If
-        ElseIf Response.StatusCode = 1 Then
+        ElseIf Response.StatusCode = ENQBStatusCode.qbsNotFound Then
             'No Customer Object Found 
             bExists = False
         Else
@@ -436,7 +436,7 @@ Public Class clsQuickBooksOE
         'We send the request to QuickBooks 
         responseMsgSet = sessMgr.DoRequests(MsgRq)
         Response = responseMsgSet.ResponseList.GetAt(responseMsgSet.ResponseList.Count - 1)
-        If Response.StatusCode = 0 Then
+        If Response.StatusCode = ENQBStatusCode.qbsOK Then
             bExists = False
             Dim customerRetList As ICustomerRetList
             customerRetList = Response.Detail
@@ -451,7 +451,7 @@ Public Class clsQuickBooksOE
                     End If
                 Next
             End If
-        ElseIf Response.StatusCode = 1 Then
+        ElseIf Response.StatusCode = ENQBStatusCode.qbsNotFound Then
             'No Customer Object Found 
             bExists = False
         Else
@@ -485,7 +485,7 @@ Public Class clsQuickBooksOE
         'We send the request to QuickBooks 
         responseMsgSet = sessMgr.DoRequests(MsgRq)
         Response = responseMsgSet.ResponseList.GetAt(responseMsgSet.ResponseList.Count - 1)
-        If Response.StatusCode = 0 Then
+        If Response.StatusCode = ENQBStatusCode.qbsOK Then
             Dim oPaymentMethodList As IPaymentMethodRetList
             oPaymentMethodList = Response.Detail
             If oPaymentMethodList IsNot Nothing Then
@@ -496,7 +496,7 @@ Public Class clsQuickBooksOE
                     End If
                 Next
             End If
-        ElseIf Response.StatusCode = 1 Then
+        ElseIf Response.StatusCode = ENQBStatusCode.qbsNotFound Then
             msPaymentMethodCheckID = Nothing
         Else
             RaiseError("While finding invoice..." & General.NewLineWithTab() & Response.StatusMessage, "IsInvoiceFound")

@@ -336,7 +336,7 @@ Partial Public Class clsQuickBooks
 
             ' A status code of 0 is success. Only this branch sets the return value to True and
             ' records the invoice as exported.
-            If Response.StatusCode = 0 Then
+            If Response.StatusCode = ENQBStatusCode.qbsOK Then
 
                 invoiceRet = Response.Detail
                 If Not invoiceRet Is Nothing Then
