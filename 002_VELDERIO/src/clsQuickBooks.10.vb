@@ -37,7 +37,7 @@ Partial Public Class clsQuickBooks
 		Dim sServiceName As String = ""
 		Dim bPropertyTaxable As Boolean = False
 		' Both texts hold msTaxID as it is when the method starts. They must match the QuickBooks
-		' status message exactly (ignoring case) for the tax-preference prompt at 377 to be shown.
+		' status message exactly (ignoring case) for the tax-preference prompt below to be shown.
 		Dim sErrorMessageVariant1 As String = "There is an invalid reference to QuickBooks InvoiceLineItem SalesTaxCode """ & msTaxID & """ in the Invoice line.  QuickBooks error message: You can't set taxable if Sales tax is turned off or the item is not a taxable item type."
 		Dim sErrorMessageVariant2 As String = "There is an invalid reference to QuickBooks item line sales tax code ref """ & msTaxID & """ in the Invoice.  QuickBooks error message: You can't set taxable if Sales tax is turned off or the item is not a taxable item type."
 		Dim strCompanyName As String = String.Empty
@@ -175,28 +175,27 @@ Partial Public Class clsQuickBooks
 			' any request is built, so a blank item name stops the export before anything is sent.
 			For i = 0 To InvoiceDetails.Count - 1
 				InvoiceDetailRow = InvoiceDetails.Item(i).Row
-				Dim strServiceName As String = String.Empty
+				Dim strServiceColumn As String = String.Empty
 
 				If My.Settings.UseServiceName = False Then
-					' This column choice is repeated at 317; both places must pick the same
+					' This column choice is repeated in the second loop; both places must pick the same
 					' column.
 					If InvoiceDetailRow("ServiceItemLabel") Is Nothing OrElse InvoiceDetailRow.IsNull("ServiceItemLabel") Then
-						strServiceName = "ServiceName"
+						strServiceColumn = "ServiceName"
 					Else
-						strServiceName = "ServiceItemLabel"
+						strServiceColumn = "ServiceItemLabel"
 					End If
 				Else
-					strServiceName = "ServiceName"
+					strServiceColumn = "ServiceName"
 				End If
 
-				If InvoiceDetailRow.IsNull(strServiceName) OrElse InvoiceDetailRow(strServiceName).ToString().Trim() = "" Then
+				If InvoiceDetailRow.IsNull(strServiceColumn) OrElse InvoiceDetailRow(strServiceColumn).ToString().Trim() = "" Then
 					RaiseEvent Errors("Blank Line (Service Item) Name found..." & General.NewLineWithTab() & ", Cannot proceed for this invoice.", "AddInvoice")
 					Return False
 				End If
 
 				'Check ItemService found in QB
-				sServiceName = ""
-				sServiceName = CStr(InvoiceDetailRow(strServiceName))
+				sServiceName = CStr(InvoiceDetailRow(strServiceColumn))
 				' Colons are removed because QuickBooks treats ':' in a FullName as a parent:child
 				' separator. The second loop strips them the same way so ItemRef names the same
 				' item.
@@ -249,7 +248,7 @@ Partial Public Class clsQuickBooks
 			End If
 			InvAddRq.RefNumber.SetValue(sInvoiceNo)
 			InvAddRq.TxnDate.SetValue(CType(InvoiceRow("InvoiceDate"), Date))
-			' PONumber is overwritten at 276 when companyFileID is present.
+			' PONumber is overwritten below when companyFileID is present.
 			InvAddRq.PONumber.SetValue(QBPONumber)
 
 			Try

@@ -20,39 +20,35 @@ Partial Public Class clsQuickBooks
     Public Overridable Function UpdateInvoiceFor11858(ByVal InvoiceRow As DataRow, ByVal InvoiceDetails As DataView, ByVal EditSequence As String) As Boolean
 
         Dim retVal As Boolean = False
-        Dim bIsCustomerFound As Boolean
+        Dim bMapCustomer As Boolean
         Dim dtRowL As DataRow
         Dim InvoiceMod As QBFC7Lib.IInvoiceMod
         Dim InvoiceLineMod As QBFC7Lib.IInvoiceLineMod
-        Dim InvoiceRetrunVal As QBFC7Lib.IInvoiceRet
+        Dim InvoiceRet As QBFC7Lib.IInvoiceRet
         Dim i As Integer
         Dim bIsSalesRepFound As Boolean
         Dim sNoTaxMsg As String = ""
         Dim sQBInvoiceRefNo As String = ""
-        Dim sLossDate As String = ""
         Dim sLocalAdjusterName As String = ""
         Dim sLocalAdjusterCode As String = ""
-        Dim bTaxable As Boolean = Nothing
-        Dim sJobID As String = ""
+        Dim bTaxable As Boolean = False
         Dim bTaxForInvoice As Boolean = False
 
         Dim sLineTax As String = "There is an invalid reference to QuickBooks InvoiceLineItem SalesTaxCode """ & msTaxID & """ in the Invoice line.  QuickBooks error message: You can't set taxable if Sales tax is turned off or the item is not a taxable item type."
         Dim sInvoiceTax As String = "There is an invalid reference to QuickBooks item line sales tax code ref """ & msTaxID & """ in the Invoice.  QuickBooks error message: You can't set taxable if Sales tax is turned off or the item is not a taxable item type."
         Dim sFileTracCustomerName As String = String.Empty
-        Dim bIsTxnLineTaxable As Boolean = False
 
         Try
             sFileTracCustomerName = GetFileTracCompanyName(InvoiceRow("CompanyName").ToString.Trim)
-            bIsCustomerFound = False
+            bMapCustomer = False
 
-            ' bIsCustomerFound ends True when the row has no QBListID or its QBListID no longer
-            ' matches a QuickBooks customer. True here means the mapping dialog must run, not that
-            ' a customer exists.
+            ' bMapCustomer ends True when the row has no QBListID or its QBListID no longer
+            ' matches a QuickBooks customer. True here means the mapping dialog must run.
             If InvoiceRow.IsNull("QBListID") OrElse InvoiceRow("QBListID").ToString.Trim = "" Then
-                bIsCustomerFound = True
+                bMapCustomer = True
             Else
                 If Not IsCustomerFound(sFileTracCustomerName, InvoiceRow("QBListID").ToString.Trim) Then
-                    bIsCustomerFound = True
+                    bMapCustomer = True
                 End If
             End If
 
@@ -61,7 +57,7 @@ Partial Public Class clsQuickBooks
 
             ' Cancelling the dialog aborts this invoice. A new mapping or added customer is
             ' written back to FileTrac so later invoices skip the dialog.
-            If bIsCustomerFound Then
+            If bMapCustomer Then
 
                 Dim fcm As New frmCustMapping
                 fcm.FileTracCustomerName = sFileTracCustomerName
@@ -194,23 +190,22 @@ Partial Public Class clsQuickBooks
 
                 dtRowL = InvoiceDetails.Item(i).Row
 
-                Dim sServiceItem As String
+                Dim sServiceColumn As String
                 If My.Settings.UseServiceName = False Then
                     If dtRowL("ServiceItemLabel") Is Nothing OrElse dtRowL.IsNull("ServiceItemLabel") Then
-                        sServiceItem = "ServiceName"
+                        sServiceColumn = "ServiceName"
                     Else
-                        sServiceItem = "ServiceItemLabel"
+                        sServiceColumn = "ServiceItemLabel"
                     End If
                 Else
-                    sServiceItem = "ServiceName"
+                    sServiceColumn = "ServiceName"
                 End If
 
-                If dtRowL.IsNull(sServiceItem) OrElse dtRowL(sServiceItem).ToString.Trim = "" Then
+                If dtRowL.IsNull(sServiceColumn) OrElse dtRowL(sServiceColumn).ToString.Trim = "" Then
                     RaiseEvent Errors("Blank Line (Service Item) Name found..." & General.NewLineWithTab() & ", Cannot proceed for this invoice.", "AddInvoice")
                     Return retVal
                 End If
-                Dim sFTServiceItemName As String = ""
-                sFTServiceItemName = CStr(dtRowL(sServiceItem))
+                Dim sFTServiceItemName As String = CStr(dtRowL(sServiceColumn))
                 ' A colon separates parent and child in a QuickBooks FullName, so it is removed to
                 ' keep the name a single item. The second loop strips it the same way so the names
                 ' match.
@@ -415,12 +410,12 @@ Partial Public Class clsQuickBooks
 
             If Response.StatusCode = QBFC7Lib.ENQBStatusCode.qbsOK Then
 
-                InvoiceRetrunVal = Response.Detail
-                If Not InvoiceRetrunVal Is Nothing Then
-                    msInvTxnID = InvoiceRetrunVal.TxnID.GetValue
-                    sNoTaxMsg = CStr("Invoice: " & InvoiceRow("InvoiceNumber") & " (" & sQBInvoiceRefNo & ") updated successfully - QB Txn ID: " & msInvTxnID)
+                InvoiceRet = Response.Detail
+                If Not InvoiceRet Is Nothing Then
+                    msInvTxnID = InvoiceRet.TxnID.GetValue
+                    sNoTaxMsg = "Invoice: " & InvoiceRow("InvoiceNumber") & " (" & sQBInvoiceRefNo & ") updated successfully - QB Txn ID: " & msInvTxnID
                 Else
-                    sNoTaxMsg = CStr("Invoice: " & InvoiceRow("InvoiceNumber") & " (" & sQBInvoiceRefNo & ") updated successfully.")
+                    sNoTaxMsg = "Invoice: " & InvoiceRow("InvoiceNumber") & " (" & sQBInvoiceRefNo & ") updated successfully."
                 End If
 
                 retVal = True

@@ -25,31 +25,30 @@ Partial Public Class clsQuickBooks
         Dim sSalesRepInitial As String = ""
         Dim sClassName As String = ""
         Dim sQBCustomerID As String = ""
-        Dim sClassListID2 As String = ""
         Dim sQBItemName As String = ""
         Dim sLineItemRef As String
         Dim sLineJobID As String = ""
         Dim bTaxable As Boolean = False
         Dim sTaxItemNotFound As String = "There is an invalid reference to QuickBooks InvoiceLineItem SalesTaxCode """ & msTaxID & """ in the Invoice line.  QuickBooks error message: You can't set taxable if Sales tax is turned off or the item is not a taxable item type."
         Dim sTaxItemNotFoundAtHeader As String = "There is an invalid reference to QuickBooks item line sales tax code ref """ & msTaxID & """ in the Invoice.  QuickBooks error message: You can't set taxable if Sales tax is turned off or the item is not a taxable item type."
-        Dim icountExp As Integer = 0
+        Dim iACID As Integer = 0
         Dim sCustomerNameForDraroLorCustomerID As String = String.Empty
         Dim bLineTaxable As Boolean = False
-        Dim CustomerAlreadyMapped As Boolean
+        Dim bSalesRepFound As Boolean
 
         Try
 
             '#573
-            icountExp = General.ACID
+            iACID = General.ACID
             ' Certain General.ACID values hand the whole export to their own routines and return
             ' at once; nothing below runs for them.
-            If icountExp = 1400 Or icountExp = 1904 Then
+            If iACID = 1400 Or iACID = 1904 Then
                 bal = AddInvoiceFor1400_1904(InvoiceRow, InvoiceDetails)
                 Return bal
             End If
 
             '573
-            If icountExp = 17024 Then 'Address Case Number
+            If iACID = 17024 Then 'Address Case Number
                 bal = AddInvoiceFor17024(InvoiceRow, InvoiceDetails)
                 Return bal
             End If
@@ -147,14 +146,14 @@ Partial Public Class clsQuickBooks
                 End If
 
                 If sSalesRepInitial.Trim <> "" Then
-                    CustomerAlreadyMapped = IsSalesRepFound(sSalesRepInitial, sAdjName)
+                    bSalesRepFound = IsSalesRepFound(sSalesRepInitial, sAdjName)
                 Else
-                    CustomerAlreadyMapped = False
+                    bSalesRepFound = False
                 End If
 
             Catch ex As Exception
                 ' Any failure in the sales rep lookup just leaves the invoice without a sales rep.
-                CustomerAlreadyMapped = False
+                bSalesRepFound = False
             End Try
 
             Try
@@ -243,7 +242,6 @@ HandleClassMapping:
                     RaiseEvent Errors("Blank Line (Service Item) Name found..." & General.NewLineWithTab() & ", Cannot proceed for this invoice.", "AddInvoice")
                     Return False
                 End If
-                sQBItemName = ""
                 sQBItemName = CStr(oInvoiceDetailsRow(sLineItemRef))
 
 
@@ -318,7 +316,7 @@ HandleClassMapping:
 
             ' The sales rep is set only when the lookup succeeded, using the ListID held in
             ' msRepListID.
-            If (CustomerAlreadyMapped) Then
+            If (bSalesRepFound) Then
                 InvoiceAdd.SalesRepRef.ListID.SetValue(msRepListID)
             End If
 
@@ -400,7 +398,7 @@ HandleClassMapping:
             Response = responseMsgSet.ResponseList.GetAt(responseMsgSet.ResponseList.Count - 1)
 
             ' Status 0 means QuickBooks accepted the invoice.
-            If Response.StatusCode = ENQBStatusCode.qbsOK Then ' If the status code is 0, it means this request was processed successfully.
+            If Response.StatusCode = ENQBStatusCode.qbsOK Then
                 Dim addRet As IInvoiceRet = Response.Detail
                 Dim sdetail As String
                 If Not addRet Is Nothing Then

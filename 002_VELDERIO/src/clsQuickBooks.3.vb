@@ -27,7 +27,7 @@ Partial Public Class clsQuickBooks
 
         Dim blnRetVal As Boolean = False
         Dim hasTax As Boolean
-        Dim sInvoiceNumber As String = ""
+        Dim sPONumber As String = ""
         Dim sQBInvNo As String = ""
         Dim sFileTracCustName As String = ""
         Dim sClassCode As String = ""
@@ -35,7 +35,7 @@ Partial Public Class clsQuickBooks
         Dim sUserCode As String = ""
         Dim sQBCustomerListID As String = ""
         Dim sJobListID As String = ""
-        Dim bTaxable As Boolean
+        Dim bSalesRepFound As Boolean
         hasTax = False
 
         ' Code added on 26th Dec, 2008
@@ -138,8 +138,7 @@ Partial Public Class clsQuickBooks
 
             'Get values in case of Sales Rep is used
             Try
-                ' bTaxable only records whether the sales rep was found. It controls SalesRepRef,
-                ' not tax. Any failure here just leaves the rep off the invoice.
+                ' Any failure here just leaves the rep off the invoice.
                 If InvoiceRow.IsNull("adjName") = False Then
                     sSalesRepName = InvoiceRow("adjName")
                 Else
@@ -147,12 +146,12 @@ Partial Public Class clsQuickBooks
                 End If
                 If InvoiceRow.IsNull("UserCode") = False Then sUserCode = InvoiceRow("UserCode") Else sUserCode = ""
                 If sUserCode.Trim() <> "" Then
-                    bTaxable = Me.IsSalesRepFound(sUserCode, sSalesRepName)
+                    bSalesRepFound = Me.IsSalesRepFound(sUserCode, sSalesRepName)
                 Else
-                    bTaxable = False
+                    bSalesRepFound = False
                 End If
             Catch ex As Exception
-                bTaxable = False
+                bSalesRepFound = False
             End Try
 
             ' Add Class if doesn't exists
@@ -213,8 +212,7 @@ Partial Public Class clsQuickBooks
                     Return False
                 End If
 
-                Dim sServiceItem As String = ""
-                sServiceItem = CType(rowInvoiceDetails(sServiceName), String)
+                Dim sServiceItem As String = CType(rowInvoiceDetails(sServiceName), String)
                 ' Colons are removed so the name is not read as a parent:sub-item path. The second
                 ' loop strips them the same way.
                 sServiceItem = sServiceItem.Replace(":", String.Empty)
@@ -230,12 +228,12 @@ Partial Public Class clsQuickBooks
             Next iLoop
 
             If InvoiceRow.IsNull("ClaimFileID") = False Then
-                sInvoiceNumber = CType(InvoiceRow("ClaimFileID"), String)
+                sPONumber = CType(InvoiceRow("ClaimFileID"), String)
 
                 ' Only the rightmost 25 characters are kept. For example, a 30-character
                 ' ClaimFileID drops its first 5.
-                If sInvoiceNumber.Length > 25 Then
-                    sInvoiceNumber = sInvoiceNumber.Substring(sInvoiceNumber.Length - 25, 25)
+                If sPONumber.Length > 25 Then
+                    sPONumber = sPONumber.Substring(sPONumber.Length - 25, 25)
                 End If
             End If
             sQBInvNo = CType(InvoiceRow("QBInvoiceNumber"), String)
@@ -245,33 +243,33 @@ Partial Public Class clsQuickBooks
             MsgRq.Attributes.OnError = ENRqOnError.roeRollback
 
             'Create Invoice Update request.
-            Dim InvoiceAdd As QBFC7Lib.IInvoiceMod
-            InvoiceAdd = MsgRq.AppendInvoiceModRq()
+            Dim InvoiceMod As QBFC7Lib.IInvoiceMod
+            InvoiceMod = MsgRq.AppendInvoiceModRq()
 
             ' TxnID and EditSequence must match the invoice's current state in QuickBooks, or the
             ' modify is rejected.
-            InvoiceAdd.TxnID.SetValue(CType(InvoiceRow("QBTxnID"), String))
-            InvoiceAdd.EditSequence.SetValue(EditSequence)
+            InvoiceMod.TxnID.SetValue(CType(InvoiceRow("QBTxnID"), String))
+            InvoiceMod.EditSequence.SetValue(EditSequence)
             'Add Customer Job
             If My.Settings.UseCustomerJob = True Then
                 ' When a job was resolved it replaces the customer, because the job is what the
                 ' invoice is filed under.
                 If Not String.IsNullOrEmpty(sJobListID) Then
-                    InvoiceAdd.CustomerRef.ListID.SetValue(sJobListID.Trim())
+                    InvoiceMod.CustomerRef.ListID.SetValue(sJobListID.Trim())
                 Else
-                    InvoiceAdd.CustomerRef.ListID.SetValue(sQBCustomerListID.Trim())
+                    InvoiceMod.CustomerRef.ListID.SetValue(sQBCustomerListID.Trim())
                 End If
             Else
-                InvoiceAdd.CustomerRef.ListID.SetValue(sQBCustomerListID.Trim())
+                InvoiceMod.CustomerRef.ListID.SetValue(sQBCustomerListID.Trim())
             End If
-            InvoiceAdd.RefNumber.SetValue(sQBInvNo)
+            InvoiceMod.RefNumber.SetValue(sQBInvNo)
 
             'Add invoice date
-            InvoiceAdd.TxnDate.SetValue(CType(InvoiceRow("InvoiceDate"), Date))
+            InvoiceMod.TxnDate.SetValue(CType(InvoiceRow("InvoiceDate"), Date))
 
 
             'Add a PO Number
-            InvoiceAdd.PONumber.SetValue(sInvoiceNumber)
+            InvoiceMod.PONumber.SetValue(sPONumber)
 
             ' Create Taxable value if exists
             Try
@@ -287,31 +285,31 @@ Partial Public Class clsQuickBooks
             End Try
 
             'Add a Memo
-            InvoiceAdd.Memo.SetValue(Me.GetMemoValue(InvoiceRow))
+            InvoiceMod.Memo.SetValue(Me.GetMemoValue(InvoiceRow))
 
             'Add a Class Reference
             Select Case My.Settings.UseFileCodeAsClassCodeNew
                 Case 1
-                    If sClassCode.Trim() <> "" Then InvoiceAdd.ClassRef.FullName.SetValue(sClassCode)
+                    If sClassCode.Trim() <> "" Then InvoiceMod.ClassRef.FullName.SetValue(sClassCode)
                 Case 2
                     ' sClassListID is a class field, so it still holds whatever an earlier mode-2
                     ' call stored if this call did not set it.
-                    If sClassListID.Trim() <> "" Then InvoiceAdd.ClassRef.ListID.SetValue(sClassListID)
+                    If sClassListID.Trim() <> "" Then InvoiceMod.ClassRef.ListID.SetValue(sClassListID)
                 Case 3
-                    InvoiceAdd.ClassRef.ListID.SetEmpty()
+                    InvoiceMod.ClassRef.ListID.SetEmpty()
             End Select
 
-            If (bTaxable = True) Then InvoiceAdd.SalesRepRef.ListID.SetValue(msRepListID)
+            If (bSalesRepFound = True) Then InvoiceMod.SalesRepRef.ListID.SetValue(msRepListID)
 
             For iLoop As Integer = 0 To (InvoiceDetails.Count - 1)
                 Dim rowInvoiceDetails As DataRow = InvoiceDetails(iLoop).Row
 
-                Dim invLineItemAdd As IInvoiceLineMod
-                invLineItemAdd = InvoiceAdd.ORInvoiceLineModList.Append.InvoiceLineMod
+                Dim invLineItemMod As IInvoiceLineMod
+                invLineItemMod = InvoiceMod.ORInvoiceLineModList.Append.InvoiceLineMod
 
                 ' A TxnLineID of -1 sends each row as a new line, so the invoice's lines are
                 ' replaced by exactly these detail rows.
-                invLineItemAdd.TxnLineID.SetValue(-1)
+                invLineItemMod.TxnLineID.SetValue(-1)
 
                 'AddItem
                 Dim sServiceItem As String = String.Empty
@@ -332,19 +330,19 @@ Partial Public Class clsQuickBooks
                 Else
                     sServiceItem = sServiceItem.Trim()
                 End If
-                invLineItemAdd.ItemRef.FullName.SetValue(sServiceItem)
+                invLineItemMod.ItemRef.FullName.SetValue(sServiceItem)
 
                 'Add a Description
-                If (Not rowInvoiceDetails.IsNull("invLineDescription")) Then invLineItemAdd.Desc.SetValue(rowInvoiceDetails("invLineDescription"))
+                If (Not rowInvoiceDetails.IsNull("invLineDescription")) Then invLineItemMod.Desc.SetValue(rowInvoiceDetails("invLineDescription"))
                 ' added rounding 4/15/08
                 If Not InvoiceRow.IsNull("invoiceVoidDate") Then
-                    invLineItemAdd.Quantity.SetValue(0)
-                    invLineItemAdd.Amount.SetValue(0)
+                    invLineItemMod.Quantity.SetValue(0)
+                    invLineItemMod.Amount.SetValue(0)
                 Else
                     ' Val reads the leading number from the text. Quantity is rounded to 2 places
                     ' and rate to 3; for example, a rate of 12.34567 becomes 12.346.
-                    invLineItemAdd.Quantity.SetValue(Math.Round(Val(rowInvoiceDetails("invLineQty")), 2))
-                    invLineItemAdd.ORRatePriceLevel.Rate.SetValue(Math.Round(Val(rowInvoiceDetails("invLineAmount")), 3))
+                    invLineItemMod.Quantity.SetValue(Math.Round(Val(rowInvoiceDetails("invLineQty")), 2))
+                    invLineItemMod.ORRatePriceLevel.Rate.SetValue(Math.Round(Val(rowInvoiceDetails("invLineAmount")), 3))
                 End If
                 'Add Tax value if exists
                 If rowInvoiceDetails("svcTaxable") IsNot Nothing AndAlso Not rowInvoiceDetails.IsNull("svcTaxable") AndAlso CInt(rowInvoiceDetails("svcTaxable")) Then
@@ -359,10 +357,10 @@ Partial Public Class clsQuickBooks
                     ' and the line is taxable. Otherwise the non-tax code is used if one is known,
                     ' or no code is sent. Errors are ignored so the line still goes out.
                     If Not String.IsNullOrEmpty(Me.msTaxID) AndAlso hasTax AndAlso bLineTaxable Then
-                        invLineItemAdd.SalesTaxCodeRef.ListID.SetValue(Me.msTaxID)
+                        invLineItemMod.SalesTaxCodeRef.ListID.SetValue(Me.msTaxID)
                     Else
                         If Not String.IsNullOrEmpty(Me.msNonTaxID) Then
-                            invLineItemAdd.SalesTaxCodeRef.ListID.SetValue(Me.msNonTaxID)
+                            invLineItemMod.SalesTaxCodeRef.ListID.SetValue(Me.msNonTaxID)
                         End If
                     End If
                 Catch exp As Exception

@@ -23,32 +23,26 @@ Partial Public Class clsQuickBooks
         Dim invoiceRet As QBFC7Lib.IInvoiceRet
         Dim strRefNumber As String = ""
         Dim InvoiceLineRow As DataRow
-        Dim intClassIndex As Integer
         Dim bIsTaxAuto As Boolean = False
         Dim strClaimFileID As String = ""
         Dim strQBClassCode As String = ""
         Dim strAdjName As String = ""
         Dim strUserCode As String = ""
-        Dim strCustomerListID As String = ""
         Dim strQBCustomerListID As String = ""
         Dim strServiceItemListID As String = ""
         Dim strTaxError As String
-        Dim strAdjNotFoundError As String
+        Dim strTaxErrorAtHeader As String
         Dim bIsSalesRepFound As Boolean
         Dim strQBJobListID As String = ""
-        bIsTaxAuto = False
         ' Both texts must equal the QuickBooks status message after Trim and ToUpper, or the
         ' tax-preferences message box is not shown.
         strTaxError = "There is an invalid reference to QuickBooks InvoiceLineItem SalesTaxCode """ & msTaxID & """ in the Invoice line.  QuickBooks error message: You can't set taxable if Sales tax is turned off or the item is not a taxable item type."
-        strAdjNotFoundError = "There is an invalid reference to QuickBooks item line sales tax code ref """ & msTaxID & """ in the Invoice.  QuickBooks error message: You can't set taxable if Sales tax is turned off or the item is not a taxable item type."
-        intClassIndex = 0
+        strTaxErrorAtHeader = "There is an invalid reference to QuickBooks item line sales tax code ref """ & msTaxID & """ in the Invoice.  QuickBooks error message: You can't set taxable if Sales tax is turned off or the item is not a taxable item type."
         Dim FTCompanyName As String = String.Empty
-        Dim bIsNontaxable As Boolean = False
         Dim dblQty As Double = 0.0
         Dim dblTotalAmt As Double = 0.0
         Try
 
-            intClassIndex = General.ACID
             FTCompanyName = GetFileTracCompanyName(InvoiceRow("CompanyName").ToString.Trim)
 
 
@@ -275,8 +269,8 @@ Partial Public Class clsQuickBooks
             ElseIf Response.StatusCode = 3140 Then     ' Error tax code
                 ' Only a 3140 whose message matches one of the tax texts gets the message box. Any
                 ' other 3140 is reported like every other failure.
-                If String.Equals(Response.StatusMessage.Trim.ToUpper, strTaxError.Trim.ToUpper) = True OrElse String.Equals(Response.StatusMessage.Trim.ToUpper, strAdjNotFoundError.Trim.ToUpper) = True Then
-                    System.Windows.Forms.MessageBox.Show("QB utility is unable to export taxable invoices to QB, since tax settings are off for this QB company file." & vbCrLf & "Please turn it on in order to export taxable invoices in QB." & vbCrLf & "(To turn it on Goto QB -> Edit -> Preferences" & ChrW(8230) & " -> Sales Tax -> Company Preferences menu option).", "QuickBooks", Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Error)
+                If String.Equals(Response.StatusMessage.Trim.ToUpper, strTaxError.Trim.ToUpper) = True OrElse String.Equals(Response.StatusMessage.Trim.ToUpper, strTaxErrorAtHeader.Trim.ToUpper) = True Then
+                    System.Windows.Forms.MessageBox.Show("QB utility is unable to export taxable invoices to QB, since tax settings are off for this QB company file." & vbCrLf & "Please turn it on in order to export taxable invoices in QB." & vbCrLf & "(To turn it on Goto QB -> Edit -> Preferences… -> Sales Tax -> Company Preferences menu option).", "QuickBooks", Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Error)
                     _returnValue = False
                     RaiseEvent Errors("While exporting invoice: " & InvoiceRow("InvoiceNumber") & "..." & General.NewLineWithTab() & Response.StatusMessage, "AddInvoice")
                     Exit Function

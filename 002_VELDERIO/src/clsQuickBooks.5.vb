@@ -11,7 +11,7 @@ Partial Public Class clsQuickBooks
         Dim InvLine As IInvoiceLineMod
         Dim invRet As IInvoiceRet
         Dim bUseIsTaxable As Boolean
-        Dim blnIsServiceItemFound As Boolean
+        Dim blnMapServiceItem As Boolean
         Dim frmCustMap As frmCustMapping
         Dim frmServAdjuster As frmServiceAdjuster
         Dim lsRefNum As String
@@ -25,7 +25,6 @@ Partial Public Class clsQuickBooks
 
         lsRefNum = ""
         Dim tempRowItem As DataRow
-        Dim Memo As String
         SalesRepCode = ""
         Dim blnIsSalesRepFound As Boolean
 
@@ -35,7 +34,6 @@ Partial Public Class clsQuickBooks
         lsQBServiceListID = ""
         lsQBCustID = ""
         SalesRepName = ""
-        lsQBServiceListID = ""
 
         bUseIsTaxable = False
 
@@ -49,16 +47,12 @@ Partial Public Class clsQuickBooks
             """ in the Invoice." & _
             "  QuickBooks error message: You can't set taxable if Sales tax is turned off or the item is not a taxable item type."
 
-        Dim iACID As Integer = 0
         Dim strQBCompanyName As String = String.Empty
         Dim blnMapCustomer As Boolean = False
-        Dim sngQty As Double = 0
-        Dim sngRate As Double = 0
+        Dim dblQty As Double = 0
+        Dim dblAmount As Double = 0
 
         Try
-            ' UpdateInvoiceFor12992
-            iACID = General.ACID
-
             strQBCompanyName = GetFileTracCompanyName(InvoiceRow("CompanyName").ToString.Trim)
 
             blnMapCustomer = False
@@ -172,17 +166,17 @@ Partial Public Class clsQuickBooks
                 End If
             End If
 
-            blnIsServiceItemFound = False
+            blnMapServiceItem = False
 
             If InvoiceRow.IsNull("QBServiceListID") OrElse InvoiceRow("QBServiceListID").ToString.Trim() = "" Then
-                blnIsServiceItemFound = True
+                blnMapServiceItem = True
             Else
                 ' True here means the service item has to be mapped: the row has no
                 ' QBServiceListID, or that ID is not found in QuickBooks.
-                blnIsServiceItemFound = Not IsServiceItemListIDFound(InvoiceRow("QBServiceListID").ToString.Trim())
+                blnMapServiceItem = Not IsServiceItemListIDFound(InvoiceRow("QBServiceListID").ToString.Trim())
             End If
 
-            If blnIsServiceItemFound Then
+            If blnMapServiceItem Then
                 frmServAdjuster = New frmServiceAdjuster
                 frmServAdjuster.AdjName = SalesRepName
                 frmServAdjuster.objQuickBooks = Me
@@ -224,7 +218,7 @@ Partial Public Class clsQuickBooks
 
             ' Update the qbfc message request
             MsgRq.ClearRequests()
-            MsgRq.Attributes.OnError = CType(1, ENRqOnError)
+            MsgRq.Attributes.OnError = ENRqOnError.roeContinue
             ' After ClearRequests this InvoiceMod is the only request in the set, so the last
             ' response read below is its reply.
             inv = MsgRq.AppendInvoiceModRq
@@ -269,9 +263,7 @@ Partial Public Class clsQuickBooks
             End Try
 
             ' Add Memo field
-            Memo = GetMemoValue(InvoiceRow)
-
-            inv.Memo.SetValue(Memo)
+            inv.Memo.SetValue(GetMemoValue(InvoiceRow))
 
             If My.Settings.UseFileCodeAsClassCode Then
                 If lsClassCode.Trim <> "" Then
@@ -291,8 +283,8 @@ Partial Public Class clsQuickBooks
                 ' Quantities and amounts are summed over all detail rows; Val turns non-numeric
                 ' text into 0. For example, quantities 1.5 and 2 with amounts 100.25 and 50 give
                 ' one line of 3.5 for 150.25.
-                sngQty = sngQty + Val(tempRowItem("invLineQty"))
-                sngRate = sngRate + Val(tempRowItem("InvLineAmt"))
+                dblQty = dblQty + Val(tempRowItem("invLineQty"))
+                dblAmount = dblAmount + Val(tempRowItem("InvLineAmt"))
             Next
 
             ' QuickBooks treats lines left out of an InvoiceMod as deleted, so sending only this
@@ -300,7 +292,7 @@ Partial Public Class clsQuickBooks
             InvLine = inv.ORInvoiceLineModList.Append().InvoiceLineMod
             ' A TxnLineID of -1 tells QuickBooks to add this as a new line rather than change an
             ' existing one.
-            InvLine.TxnLineID.SetValue(CStr(-1))
+            InvLine.TxnLineID.SetValue("-1")
             InvLine.ItemRef.ListID.SetValue(lsQBServiceListID)
             InvLine.Desc.SetValue("")
             ' Case:3140
@@ -310,8 +302,8 @@ Partial Public Class clsQuickBooks
                 InvLine.Amount.SetValue(0.0)
             Else
                 ' Rounding to two decimals happens once, after summing, not per detail row.
-                InvLine.Quantity.SetValue(Math.Round(sngQty, 2))
-                InvLine.Amount.SetValue(Math.Round(sngRate, 2))
+                InvLine.Quantity.SetValue(Math.Round(dblQty, 2))
+                InvLine.Amount.SetValue(Math.Round(dblAmount, 2))
             End If
             'Case :3140
             Try

@@ -11,12 +11,11 @@ Partial Public Class clsQuickBooks
     Public Overridable Function AddInvoiceFor1400_1904(ByVal InvoiceRow As DataRow, ByVal InvoiceDetails As DataView) As Boolean
 
         Dim isTaxable As Boolean
-        Dim bIsCustomerFound As Boolean
+        Dim bMapCustomer As Boolean
 
         Dim row As DataRow
-        Dim rowCtr As Integer
         Dim invoiceAdd As QBFC7Lib.IInvoiceAdd
-        Dim linePart2Add As QBFC7Lib.IInvoiceLineAdd
+        Dim invoiceLineAdd As QBFC7Lib.IInvoiceLineAdd
         Dim invoiceRet As QBFC7Lib.IInvoiceRet
 
         Dim i As Integer
@@ -37,12 +36,11 @@ Partial Public Class clsQuickBooks
         adjName = ""
         UserCode = ""
         companyFileID = ""
-        customerID = ""
         ClaimRep = ""
         isTaxable = False
         Dim taxErrVal As String
         Dim taxErrVal1 As String
-        Dim errVal As String = ""
+        Dim logMessage As String = ""
 
         ' These are the QBFC Error msgs for the Tax settings are off in QB.
         taxErrVal = "There is an invalid reference to QuickBooks InvoiceLineItem SalesTaxCode """ & msTaxID & """ in the Invoice line.  QuickBooks error message: You can't set taxable if Sales tax is turned off or the item is not a taxable item type."
@@ -50,61 +48,57 @@ Partial Public Class clsQuickBooks
         ' and upper-cased, so any other wording falls through to the generic error branch.
         taxErrVal1 = "There is an invalid reference to QuickBooks item line sales tax code ref """ & msTaxID & """ in the Invoice.  QuickBooks error message: You can't set taxable if Sales tax is turned off or the item is not a taxable item type."
         termsFieldName = ""
-        ClaimRep = ""
 
         Dim invoicePrice As Double
         Dim invoiceQty As Double
 
         invoiceQty = 0.0
         invoicePrice = 0.0
-        rowCtr = 0
         Dim strAdjuster As String = "Adjusting"
-        customerID = ""
-        Dim termsID As String = String.Empty
-        Dim prjectID As String = String.Empty
+        Dim customerName As String = String.Empty
+        Dim jobListID As String = String.Empty
         Dim pmtRefNo As String = String.Empty
         Dim TPASPmtRefNo As String
 
         TPASPmtRefNo = String.Empty
         Try
 
-            ' termsID holds the customer name. It is used for the mapping dialog, the customer and
-            ' job lookups, and AddCustomer.
-            termsID = GetFileTracCompanyName(InvoiceRow("CompanyName").ToString().Trim())
+            ' It is used for the mapping dialog, the customer and job lookups, and AddCustomer.
+            customerName = GetFileTracCompanyName(InvoiceRow("CompanyName").ToString().Trim())
 
-            bIsCustomerFound = False
+            bMapCustomer = False
 
             '---- Checking whether Ins Company is mapped with the QB Customer For Filed CustomerListID ----
             If InvoiceRow.IsNull("QBListID") OrElse InvoiceRow("QBListID").ToString().Trim() = "" Then
                 ' True here means the mapping dialog must run, either because the row has no list
                 ' ID or because that ID no longer exists in QuickBooks.
-                bIsCustomerFound = True
+                bMapCustomer = True
             Else
                 '---- Check whether the QBListID is exists or not in QB ----- 
-                If IsCustomerFound(termsID, InvoiceRow("QBListID").ToString().Trim()) = False Then
-                    bIsCustomerFound = True
+                If IsCustomerFound(customerName, InvoiceRow("QBListID").ToString().Trim()) = False Then
+                    bMapCustomer = True
                 End If
             End If
 
 
-            If bIsCustomerFound = True Then
+            If bMapCustomer = True Then
                 formCustMap = New frmCustMapping
-                formCustMap.FileTracCustomerName = termsID
+                formCustMap.FileTracCustomerName = customerName
                 formCustMap.objQuickBooks = Me
                 formCustMap.ShowDialog()
                 ' Cancelling stops this invoice before any request is built.
                 If formCustMap.IsCancelClicked = True Then
-                    RaiseEvent Errors("User has cancelled to add customer '" & termsID & "'", "AddInvoice")
+                    RaiseEvent Errors("User has cancelled to add customer '" & customerName & "'", "AddInvoice")
                     Return False
                 ElseIf formCustMap.IsCustomerMapped = True Then
                     customerID = formCustMap.QBCustomerID
                 ElseIf formCustMap.IsCustomerAdded = True Then
                     ' IsCustomerFound and AddCustomer leave the customer list ID in msCustTxnID,
                     ' which is read right after them.
-                    If IsCustomerFound(termsID) = True Then
+                    If IsCustomerFound(customerName) = True Then
                         customerID = msCustTxnID
                     Else
-                        If AddCustomer(termsID, InvoiceRow("CompanyAddr1").ToString(), InvoiceRow("CompanyAddr2").ToString(), InvoiceRow("CompanyCity").ToString(), InvoiceRow("CompanyState").ToString(), InvoiceRow("CompanyZIP").ToString()) = False Then
+                        If AddCustomer(customerName, InvoiceRow("CompanyAddr1").ToString(), InvoiceRow("CompanyAddr2").ToString(), InvoiceRow("CompanyCity").ToString(), InvoiceRow("CompanyState").ToString(), InvoiceRow("CompanyZIP").ToString()) = False Then
                             Return False
                         Else
                             customerID = msCustTxnID
@@ -141,15 +135,15 @@ Partial Public Class clsQuickBooks
                 End If
 
                 ' IsJobFound and AddJob leave the job list ID in msJobListID.
-                If Not IsJobFound(jobKey, termsID, customerID.Trim()) Then
-                    If AddJob(jobKey, customerID, termsID, InvoiceRow("CompanyAddr1").ToString(), InvoiceRow("CompanyAddr2").ToString(), InvoiceRow("CompanyCity").ToString(), InvoiceRow("CompanyState").ToString(), InvoiceRow("CompanyZIP").ToString()) = False Then
+                If Not IsJobFound(jobKey, customerName, customerID.Trim()) Then
+                    If AddJob(jobKey, customerID, customerName, InvoiceRow("CompanyAddr1").ToString(), InvoiceRow("CompanyAddr2").ToString(), InvoiceRow("CompanyCity").ToString(), InvoiceRow("CompanyState").ToString(), InvoiceRow("CompanyZIP").ToString()) = False Then
                         Return False
                     Else
 
-                        prjectID = msJobListID
+                        jobListID = msJobListID
                     End If
                 Else
-                    prjectID = msJobListID
+                    jobListID = msJobListID
                 End If
             End If
 
@@ -265,8 +259,8 @@ Partial Public Class clsQuickBooks
             invoiceAdd = MsgRq.AppendInvoiceAddRq()
 
             ' When a job was resolved the invoice is posted to the job, otherwise to the customer.
-            If My.Settings.UseCustomerJob AndAlso Not String.IsNullOrEmpty(prjectID) Then
-                invoiceAdd.CustomerRef.ListID.SetValue(prjectID.Trim())
+            If My.Settings.UseCustomerJob AndAlso Not String.IsNullOrEmpty(jobListID) Then
+                invoiceAdd.CustomerRef.ListID.SetValue(jobListID.Trim())
             Else
                 invoiceAdd.CustomerRef.ListID.SetValue(customerID.Trim())
             End If
@@ -339,21 +333,21 @@ Partial Public Class clsQuickBooks
                 End If
             End If
 
-            linePart2Add = invoiceAdd.ORInvoiceLineAddList.Append.InvoiceLineAdd
-            linePart2Add.ItemRef.FullName.SetValue(strAdjuster)
-            linePart2Add.Desc.SetValue(ClaimFN)
+            invoiceLineAdd = invoiceAdd.ORInvoiceLineAddList.Append.InvoiceLineAdd
+            invoiceLineAdd.ItemRef.FullName.SetValue(strAdjuster)
+            invoiceLineAdd.Desc.SetValue(ClaimFN)
             ' A voided invoice is still exported, but with zero quantity and zero amount.
             If Not InvoiceRow.IsNull("invoiceVoidDate") Then
-                linePart2Add.Quantity.SetValue(0.0)
-                linePart2Add.Amount.SetValue(0.0)
+                invoiceLineAdd.Quantity.SetValue(0.0)
+                invoiceLineAdd.Amount.SetValue(0.0)
             Else
                 ' Both totals are rounded to two decimals before they are sent.
-                linePart2Add.Quantity.SetValue(System.Math.Round(invoiceQty, 2))
-                linePart2Add.Amount.SetValue(System.Math.Round(invoicePrice, 2))
+                invoiceLineAdd.Quantity.SetValue(System.Math.Round(invoiceQty, 2))
+                invoiceLineAdd.Amount.SetValue(System.Math.Round(invoicePrice, 2))
             End If
-            linePart2Add.ServiceDate.SetValue(InvoiceRow("InvoiceDate"))
+            invoiceLineAdd.ServiceDate.SetValue(InvoiceRow("InvoiceDate"))
             If Me.QBXMLMajorVersion >= 6 Then
-                linePart2Add.Other1.SetValue(InvoiceRow("InvoiceNumber"))
+                invoiceLineAdd.Other1.SetValue(InvoiceRow("InvoiceNumber"))
             End If
 
             Try
@@ -361,10 +355,10 @@ Partial Public Class clsQuickBooks
                 ' Because isTaxable is forced False just above, the line gets msNonTaxID when it
                 ' is set, and no tax code otherwise.
                 If String.IsNullOrEmpty(msTaxID) = False AndAlso isTaxable = True Then
-                    linePart2Add.SalesTaxCodeRef.ListID.SetValue(msTaxID)
+                    invoiceLineAdd.SalesTaxCodeRef.ListID.SetValue(msTaxID)
                 Else
                     If String.IsNullOrEmpty(msNonTaxID) = False Then
-                        linePart2Add.SalesTaxCodeRef.ListID.SetValue(msNonTaxID)
+                        invoiceLineAdd.SalesTaxCodeRef.ListID.SetValue(msNonTaxID)
                     End If
                 End If
 
@@ -387,14 +381,14 @@ Partial Public Class clsQuickBooks
                 invoiceRet = Response.Detail
                 If Not invoiceRet Is Nothing Then
                     msInvTxnID = invoiceRet.TxnID.GetValue
-                    errVal = "Invoice: " & InvoiceRow("InvoiceNumber") & " (" & refNumberValue & ") saved successfully - QB Txn ID: " & msInvTxnID
+                    logMessage = "Invoice: " & InvoiceRow("InvoiceNumber") & " (" & refNumberValue & ") saved successfully - QB Txn ID: " & msInvTxnID
                 Else
-                    errVal = "Invoice: " & InvoiceRow("InvoiceNumber") & " (" & refNumberValue & ") saved successfully."
+                    logMessage = "Invoice: " & InvoiceRow("InvoiceNumber") & " (" & refNumberValue & ") saved successfully."
                 End If
 
                 ret = True
                 AddInvDetToExportedInvoiceList(CInt(InvoiceRow("InvoiceID")), CStr(InvoiceRow("InvoiceNumber")), QBInvoiceNo, msInvTxnID)
-                RaiseEvent WriteLog(errVal)
+                RaiseEvent WriteLog(logMessage)
             Else
                 ' Status 3140 with one of the two tax texts also shows a message box. Both
                 ' branches report the same error and return False.

@@ -10,7 +10,7 @@ Partial Public Class clsQuickBooks
     Public Overridable Function UpdateInvoiceFor1400_1904(ByVal InvoiceRow As DataRow, ByVal InvoiceDetails As DataView, ByVal EditSequence As String) As Boolean
         Dim invLine As DataRow
         Dim invMod As IInvoiceMod
-        Dim invLineAdd As IInvoiceLineMod
+        Dim invLineMod As IInvoiceLineMod
         Dim invRet As IInvoiceRet
         Dim idx As Integer
         Dim isInvoiceAdded As Boolean = False
@@ -21,7 +21,7 @@ Partial Public Class clsQuickBooks
         Dim UserCode As String = ""
         Dim ItemName As String = "Adjusting"
         Dim sClaimRep As String = ""
-        Dim SeedFileID As String = ""
+        Dim CompanyFileID As String = ""
         Dim InsuredName As String = ""
         Dim sRefNumber As String = ""
         Dim bTaxable As Boolean = False
@@ -42,12 +42,12 @@ Partial Public Class clsQuickBooks
 
         ' 1400 variables:
         Dim TfrmCustMap As frmCustMapping
-        Dim msCompanyName As String = System.String.Empty
+        Dim sCompanyName As String = System.String.Empty
 
 
         Try
 
-            msCompanyName = GetFileTracCompanyName(InvoiceRow("CompanyName").ToString.Trim)
+            sCompanyName = GetFileTracCompanyName(InvoiceRow("CompanyName").ToString.Trim)
 
             'If the QuickBooks List ID and CompanyName in the invoice doesn't exist
             'or
@@ -58,8 +58,7 @@ Partial Public Class clsQuickBooks
             If InvoiceRow.IsNull("QBListID") OrElse InvoiceRow("QBListID").ToString.Trim = "" Then
                 IsCustomerCreationNecessary = True
             Else
-                Dim customerFound = IsCustomerFound(msCompanyName.ToString().Trim, InvoiceRow("QBListID").ToString.Trim)
-                If customerFound = False Then
+                If Not IsCustomerFound(sCompanyName.Trim, InvoiceRow("QBListID").ToString.Trim) Then
                     IsCustomerCreationNecessary = True
                 End If
             End If
@@ -68,13 +67,13 @@ Partial Public Class clsQuickBooks
             If IsCustomerCreationNecessary Then
 
                 TfrmCustMap = New frmCustMapping
-                TfrmCustMap.FileTracCustomerName = msCompanyName
+                TfrmCustMap.FileTracCustomerName = sCompanyName
                 TfrmCustMap.objQuickBooks = Me
                 ' The dialog is modal and has three outcomes. Cancel stops the export, mapped or
                 ' added supplies a customer ID, and otherwise sQBCustomerID stays empty.
                 TfrmCustMap.ShowDialog()
                 If TfrmCustMap.IsCancelClicked Then
-                    RaiseEvent Errors("User has cancelled to add customer '" & msCompanyName & "'", "UpdateInvoice")
+                    RaiseEvent Errors("User has cancelled to add customer '" & sCompanyName & "'", "UpdateInvoice")
                     Return False
                 Else
                     If TfrmCustMap.IsCustomerMapped Then
@@ -83,11 +82,11 @@ Partial Public Class clsQuickBooks
 
                         ' The customer may already exist under this name, so it is looked up
                         ' before being added.
-                        If (IsCustomerFound(msCompanyName)) Then
+                        If (IsCustomerFound(sCompanyName)) Then
                             sQBCustomerID = msCustTxnID
                         Else
 
-                            If Not AddCustomer(msCompanyName, InvoiceRow("CompanyAddr1").ToString(), InvoiceRow("CompanyAddr2").ToString(), InvoiceRow("CompanyCity").ToString(), InvoiceRow("CompanyState").ToString(), InvoiceRow("CompanyZIP").ToString()) Then
+                            If Not AddCustomer(sCompanyName, InvoiceRow("CompanyAddr1").ToString(), InvoiceRow("CompanyAddr2").ToString(), InvoiceRow("CompanyCity").ToString(), InvoiceRow("CompanyState").ToString(), InvoiceRow("CompanyZIP").ToString()) Then
                                 Return False
                             End If
                             sQBCustomerID = msCustTxnID
@@ -121,10 +120,9 @@ Partial Public Class clsQuickBooks
                 ' text.
                 If CustomerJobName.Length > 41 Then CustomerJobName = CustomerJobName.Substring(0, 41)
 
-                Dim isCustomerJobFound = IsJobFound(CustomerJobName, msCompanyName, sQBCustomerID.Trim)
-                If isCustomerJobFound = False Then
+                If Not IsJobFound(CustomerJobName, sCompanyName, sQBCustomerID.Trim) Then
 
-                    If Not AddJob(CustomerJobName, sQBCustomerID, msCompanyName, InvoiceRow("CompanyAddr1").ToString(), InvoiceRow("CompanyAddr2").ToString(), InvoiceRow("CompanyCity").ToString(), InvoiceRow("CompanyState").ToString(), InvoiceRow("CompanyZIP").ToString()) Then
+                    If Not AddJob(CustomerJobName, sQBCustomerID, sCompanyName, InvoiceRow("CompanyAddr1").ToString(), InvoiceRow("CompanyAddr2").ToString(), InvoiceRow("CompanyCity").ToString(), InvoiceRow("CompanyState").ToString(), InvoiceRow("CompanyZIP").ToString()) Then
                         'if a job was not added to QB the invoice update cannot go on, so return here
                         Return False
                     End If
@@ -212,13 +210,13 @@ Partial Public Class clsQuickBooks
 
             If Not InvoiceRow.IsNull("companyFileID") Then
                 If Not String.IsNullOrEmpty(InvoiceRow("companyFileID").ToString()) Then
-                    SeedFileID = InvoiceRow("companyFileID").ToString.Trim
+                    CompanyFileID = InvoiceRow("companyFileID").ToString.Trim
                 End If
             End If
-            If Not String.IsNullOrEmpty(SeedFileID) Then
+            If Not String.IsNullOrEmpty(CompanyFileID) Then
                 ' Longer IDs are cut to the first 13 characters.
-                If SeedFileID.Length > 13 Then
-                    SeedFileID = SeedFileID.Substring(0, 13)
+                If CompanyFileID.Length > 13 Then
+                    CompanyFileID = CompanyFileID.Substring(0, 13)
                 End If
             End If
             If Not String.IsNullOrEmpty(My.Settings.termsFieldName) Then
@@ -263,9 +261,9 @@ Partial Public Class clsQuickBooks
             End If
 
             invMod.TxnDate.SetValue(CDate(InvoiceRow("claimDateClosed")))
-            invMod.FOB.SetValue(SeedFileID)  ' seed file ID into Customer File Number field
+            invMod.FOB.SetValue(CompanyFileID)  ' seed file ID into Customer File Number field
             If General.ACID = 1400 Then
-                ' This replaces the RefNumber set at 248. For ACID 1400 the reference becomes
+                ' This replaces the RefNumber set above. For ACID 1400 the reference becomes
                 ' InvoiceNo, otherwise the trimmed sRefNumber.
                 invMod.RefNumber.SetValue(InvoiceNo)
             Else
@@ -333,34 +331,34 @@ Partial Public Class clsQuickBooks
             End If
 
 
-            invLineAdd = invMod.ORInvoiceLineModList.Append.InvoiceLineMod
+            invLineMod = invMod.ORInvoiceLineModList.Append.InvoiceLineMod
             ' In an invoice mod, a line ID of -1 adds a new line, and lines not listed in the
             ' request are dropped. The invoice therefore ends up with this single summarised line.
-            invLineAdd.TxnLineID.SetValue(-1)
-            invLineAdd.ItemRef.FullName.SetValue("Adjusting")
-            invLineAdd.Desc.SetValue(InsuredName)
+            invLineMod.TxnLineID.SetValue(-1)
+            invLineMod.ItemRef.FullName.SetValue(ItemName)
+            invLineMod.Desc.SetValue(InsuredName)
             ' A voided invoice keeps its line but with zero quantity and amount.
             If Not InvoiceRow.IsNull("invoiceVoidDate") Then
-                invLineAdd.Quantity.SetValue(0.0)
-                invLineAdd.Amount.SetValue(0.0)
+                invLineMod.Quantity.SetValue(0.0)
+                invLineMod.Amount.SetValue(0.0)
             Else
                 ' Math.Round uses round-half-to-even by default, e.g. 10.125 becomes 10.12.
-                invLineAdd.Quantity.SetValue(System.Math.Round(invoiceTotalUnits, 2))
-                invLineAdd.Amount.SetValue(System.Math.Round(invoiceAmount, 2))
+                invLineMod.Quantity.SetValue(System.Math.Round(invoiceTotalUnits, 2))
+                invLineMod.Amount.SetValue(System.Math.Round(invoiceAmount, 2))
             End If
-            invLineAdd.ServiceDate.SetValue(CDate(InvoiceRow("InvoiceDate")))
+            invLineMod.ServiceDate.SetValue(CDate(InvoiceRow("InvoiceDate")))
             If QBXMLMajorVersion >= 6 Then
-                invLineAdd.Other1.SetValue(InvoiceRow("InvoiceNumber"))
+                invLineMod.Other1.SetValue(InvoiceRow("InvoiceNumber"))
             End If
             Try
                 ' bTaxable is forced to False, so the line gets msNonTaxID whenever that is set.
-                ' taxAuto affects only the amount added at 312.
+                ' taxAuto affects only the amount added above.
                 bTaxable = False
                 If Not String.IsNullOrEmpty(msTaxID) AndAlso bTaxable Then
-                    invLineAdd.SalesTaxCodeRef.ListID.SetValue(msTaxID)
+                    invLineMod.SalesTaxCodeRef.ListID.SetValue(msTaxID)
                 ElseIf Not String.IsNullOrEmpty(msNonTaxID) Then
 
-                    invLineAdd.SalesTaxCodeRef.ListID.SetValue(msNonTaxID)
+                    invLineMod.SalesTaxCodeRef.ListID.SetValue(msNonTaxID)
                 End If
             Catch ex As Exception
                 'ignore

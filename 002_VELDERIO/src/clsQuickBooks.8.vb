@@ -29,17 +29,17 @@ Partial Public Class clsQuickBooks
         Const MILEAGE_ITEM As String = "MILEAGE"
         Const MILEAGE_AND_OTHER_ITEM As String = "MILEAGE AND OTHER"
 
-        Dim bCustFound As Boolean
+        Dim bMapCustomer As Boolean
         Dim iCount As Integer
         Dim strErrorInfo As String = ""
-        Dim strInvoiceNumber As String = ""
+        Dim strPONumber As String = ""
         Dim AddInvoiceSuccess As Boolean = False
         Dim sClassName As String = ""
         Dim sSalesRepCode As String = ""
         Dim sSalesRepName As String = ""
         Dim strQBCustListID As String = ""
-        Dim strInvshpAddr As String = ""
-        Dim sErrMsg As String
+        Dim strQBInvoiceNumber As String = ""
+        Dim sRefNumber As String
         Dim sSuccessMsg As String
         Dim strJobListID As String = ""
 
@@ -47,29 +47,27 @@ Partial Public Class clsQuickBooks
         Dim strPremisesOperationItemListID As String = ""
         Dim strMileageItemListID As String = ""
         '******************************************************
-        Dim strTaxAmountFound As Boolean = False
+        Dim bTaxAuto As Boolean = False
         ' Both texts take msTaxID as it stands when this method starts.
         Dim strError1 As String = "There is an invalid reference to QuickBooks InvoiceLineItem SalesTaxCode """ & msTaxID & """ in the Invoice line.  QuickBooks error message: You can't set taxable if Sales tax is turned off or the item is not a taxable item type."
         Dim strError2 As String = "There is an invalid reference to QuickBooks item line sales tax code ref """ & msTaxID & """ in the Invoice.  QuickBooks error message: You can't set taxable if Sales tax is turned off or the item is not a taxable item type."
 
-        Dim iRow As Integer = 0
         Dim strACName As String = String.Empty
 
         Try
 
-            iRow = General.ACID
             strACName = GetFileTracCompanyName(InvoiceRow("CompanyName").ToString.Trim)
 
-            bCustFound = False
-            ' bCustFound is True when the customer still has to be mapped. That happens when no
+            bMapCustomer = False
+            ' bMapCustomer is True when the customer still has to be mapped. That happens when no
             ' ListID is stored, or the stored one is no longer found in the company file.
             If InvoiceRow.IsNull("QBListID") OrElse InvoiceRow("QBListID").ToString.Trim = "" Then
-                bCustFound = True
+                bMapCustomer = True
             ElseIf Not IsCustomerFound(strACName, InvoiceRow("QBListID").ToString.Trim) Then
-                bCustFound = True
+                bMapCustomer = True
             End If
 
-            If bCustFound Then
+            If bMapCustomer Then
 
                 '*****************************Customer Mapping***************************************
 
@@ -175,21 +173,21 @@ Partial Public Class clsQuickBooks
             strMileageItemListID = msItemTxnID
 
             If Not InvoiceRow.IsNull("ClaimFileID") Then
-                strInvoiceNumber = CStr(InvoiceRow("ClaimFileID"))
+                strPONumber = CStr(InvoiceRow("ClaimFileID"))
                 ' Keeps the last 25 characters. A 30-character ID keeps characters 6 through 30.
-                If strInvoiceNumber.Length > 25 Then
-                    strInvoiceNumber = strInvoiceNumber.Substring(strInvoiceNumber.Length - 25, 25)
+                If strPONumber.Length > 25 Then
+                    strPONumber = strPONumber.Substring(strPONumber.Length - 25, 25)
                 End If
             End If
 
-            strInvshpAddr = InvoiceRow("QBInvoiceNumber")
+            strQBInvoiceNumber = InvoiceRow("QBInvoiceNumber")
 
             ' Empties the shared request set so that the set sent below holds only this invoice
             ' add.
             MsgRq.ClearRequests()
 
             'Set up the IInvoiceAdd element.
-            MsgRq.Attributes.OnError = CType(1, QBFC7Lib.ENRqOnError)
+            MsgRq.Attributes.OnError = QBFC7Lib.ENRqOnError.roeContinue
             Dim InvoiceAddRq As QBFC7Lib.IInvoiceAdd
             Dim InvoiceLineAdd As QBFC7Lib.IInvoiceLineAdd
             InvoiceAddRq = MsgRq.AppendInvoiceAddRq
@@ -200,24 +198,24 @@ Partial Public Class clsQuickBooks
                 InvoiceAddRq.CustomerRef.ListID.SetValue(strQBCustListID.Trim)
             End If
 
-            sErrMsg = InvoiceRow("ClaimFileID").ToString()
+            sRefNumber = InvoiceRow("ClaimFileID").ToString()
             ' RefNumber takes the last 11 characters of ClaimFileID. A 15-character ID keeps its
             ' last 11, starting at index 4. The same text is used in the success message.
-            If Not String.IsNullOrEmpty(sErrMsg) AndAlso sErrMsg.Length > 11 Then sErrMsg = sErrMsg.Substring(sErrMsg.Length - 11, 11)
+            If Not String.IsNullOrEmpty(sRefNumber) AndAlso sRefNumber.Length > 11 Then sRefNumber = sRefNumber.Substring(sRefNumber.Length - 11, 11)
 
-            InvoiceAddRq.RefNumber.SetValue(sErrMsg)
+            InvoiceAddRq.RefNumber.SetValue(sRefNumber)
 
             InvoiceAddRq.TxnDate.SetValue(InvoiceRow("InvoiceDate"))
 
-            InvoiceAddRq.PONumber.SetValue(strInvoiceNumber)
+            InvoiceAddRq.PONumber.SetValue(strPONumber)
 
             'Here is checking whether the export settings for taxes is true or not
             Try
                 If InvoiceRow("taxAuto") Is Nothing OrElse InvoiceRow.IsNull("taxAuto") OrElse _
                     CInt(InvoiceRow("taxAuto")) = 0 Then
-                    strTaxAmountFound = False
+                    bTaxAuto = False
                 Else
-                    strTaxAmountFound = True
+                    bTaxAuto = True
                 End If
             Catch e As Exception
 
@@ -302,27 +300,27 @@ Partial Public Class clsQuickBooks
             '**************************Checking for status code in response*************************
 
             If Response.StatusCode = QBFC7Lib.ENQBStatusCode.qbsOK Then
-                Dim CreditMemoRetList As QBFC7Lib.IInvoiceRet
+                Dim InvoiceRet As QBFC7Lib.IInvoiceRet
 
-                CreditMemoRetList = Response.Detail
-                If (Not CreditMemoRetList Is Nothing) Then
-                    msInvTxnID = CreditMemoRetList.TxnID.GetValue()
-                    sSuccessMsg = "Invoice: " & InvoiceRow("InvoiceNumber") & " (" & sErrMsg & ") saved successfully - QB Txn ID: " & msInvTxnID
+                InvoiceRet = Response.Detail
+                If (Not InvoiceRet Is Nothing) Then
+                    msInvTxnID = InvoiceRet.TxnID.GetValue()
+                    sSuccessMsg = "Invoice: " & InvoiceRow("InvoiceNumber") & " (" & sRefNumber & ") saved successfully - QB Txn ID: " & msInvTxnID
                 Else
-                    sSuccessMsg = "Invoice: " & InvoiceRow("InvoiceNumber") & " (" & sErrMsg & ") saved successfully."
+                    sSuccessMsg = "Invoice: " & InvoiceRow("InvoiceNumber") & " (" & sRefNumber & ") saved successfully."
                 End If
                 AddInvoiceSuccess = True
 
                 ' Records the exported invoice with its number, QBInvoiceNumber and transaction
                 ' ID.
-                AddInvDetToExportedInvoiceList(CInt(InvoiceRow("InvoiceID")), CStr(InvoiceRow("InvoiceNumber")), strInvshpAddr, msInvTxnID)
+                AddInvDetToExportedInvoiceList(CInt(InvoiceRow("InvoiceID")), CStr(InvoiceRow("InvoiceNumber")), strQBInvoiceNumber, msInvTxnID)
 
                 RaiseEvent WriteLog(sSuccessMsg)
             ElseIf Response.StatusCode = 3140 Then
                 ' Compares the trimmed, upper-cased message against the two tax-off texts built
                 ' above. A match only adds the dialog; Errors is raised either way.
                 If String.Equals(Response.StatusMessage.Trim.ToUpper, strError1.Trim.ToUpper) OrElse String.Equals(Response.StatusMessage.Trim.ToUpper, strError2.Trim.ToUpper) Then
-                    MessageBox.Show("QB utility is unable to export taxable invoices to QB, since tax settings are off for this QB company file." & vbCrLf & "Please turn it on in order to export taxable invoices in QB." & vbCrLf & "(To turn it on Goto QB -> Edit -> Preferences" & ChrW(8230) & " -> Sales Tax -> Company Preferences menu option).", "QuickBooks", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    MessageBox.Show("QB utility is unable to export taxable invoices to QB, since tax settings are off for this QB company file." & vbCrLf & "Please turn it on in order to export taxable invoices in QB." & vbCrLf & "(To turn it on Goto QB -> Edit -> Preferences… -> Sales Tax -> Company Preferences menu option).", "QuickBooks", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     AddInvoiceSuccess = False
                     RaiseEvent Errors("While exporting invoice: " & InvoiceRow("InvoiceNumber") & "..." & General.NewLineWithTab() & Response.StatusMessage, "AddInvoice")
                 Else

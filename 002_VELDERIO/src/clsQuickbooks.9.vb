@@ -9,14 +9,14 @@ Partial Public Class clsQuickBooks
     'Update the existing invoice as per FileTrac export invoice table details
     Public Overridable Function UpdateInvoiceFor17024(ByVal InvoiceRow As DataRow, ByVal InvoiceDetails As DataView, ByVal EditSequence As String) As Boolean
 
-        Dim bIsCustomerMapped As Boolean
+        Dim bMapCustomer As Boolean
         Dim FoundRow As DataRow
         Dim ExTaxableSubTotal As Double
         Dim TaxableQty As Double
         Dim ExExpenseSubTotal As Double
         Dim ExpenseQty As Double
-        Dim InvoiceAddMod As IInvoiceMod
-        Dim InvoiceLineAddMod As IInvoiceLineMod
+        Dim InvoiceMod As IInvoiceMod
+        Dim InvoiceLineMod As IInvoiceLineMod
         Dim invoiceRet As IInvoiceRet
         Dim ix As Integer
         Dim bUpdateExportStatus As Boolean = False
@@ -32,43 +32,40 @@ Partial Public Class clsQuickBooks
         Dim sJobListTxnID As String = ""
         Dim bTaxAuto As Boolean = False
         ' These two texts are matched against the status message of a 3140 response.
-        Dim sInvLineDesc3140OnInvLine As String = "There is an invalid reference to QuickBooks InvoiceLineItem SalesTaxCode """ & msTaxID & """ in the Invoice line.  QuickBooks error message: You can't set taxable if Sales tax is turned off or the item is not a taxable item type."
-        Dim sInvLineDesc3140Custom As String = "There is an invalid reference to QuickBooks item line sales tax code ref """ & msTaxID & """ in the Invoice.  QuickBooks error message: You can't set taxable if Sales tax is turned off or the item is not a taxable item type."
-        Dim ACID As Integer = 0
-        Dim sInvoiceCUtomerName As String = String.Empty
-        Dim sLineDesc As String = "STANDARD"
-        Dim sTaxCodeOnInvoice As String = "MILEAGE"
-        Dim sLineDescUS As String = "MILEAGE AND OTHER"
-        Dim sServiceItemAccount As String
-        Dim sTaxCodeOnInvoiceLine As String
+        Dim sLineTaxError As String = "There is an invalid reference to QuickBooks InvoiceLineItem SalesTaxCode """ & msTaxID & """ in the Invoice line.  QuickBooks error message: You can't set taxable if Sales tax is turned off or the item is not a taxable item type."
+        Dim sInvoiceTaxError As String = "There is an invalid reference to QuickBooks item line sales tax code ref """ & msTaxID & """ in the Invoice.  QuickBooks error message: You can't set taxable if Sales tax is turned off or the item is not a taxable item type."
+        Dim sInvoiceCustomerName As String = String.Empty
+        Dim sServiceItemName As String = "STANDARD"
+        Dim sMileageItemName As String = "MILEAGE"
+        Dim sMileageItemDesc As String = "MILEAGE AND OTHER"
+        Dim sServiceItemListID As String
+        Dim sMileageItemListID As String
 
         Try
 
-            ACID = General.ACID
+            sInvoiceCustomerName = GetFileTracCompanyName(InvoiceRow.Item("CompanyName").ToString().Trim())
 
-            sInvoiceCUtomerName = GetFileTracCompanyName((InvoiceRow.Item("CompanyName")).ToString().Trim())
-
-            bIsCustomerMapped = False
+            bMapCustomer = False
 
             ' True here means the customer must go through the mapping dialog: either no QBListID
             ' is stored, or that ID no longer matches the company name.
             If InvoiceRow.IsNull("QBListID") OrElse InvoiceRow.Item("QBListID").ToString().Trim() = "" Then
-                bIsCustomerMapped = True
+                bMapCustomer = True
             Else
-                If Not IsCustomerFound(sInvoiceCUtomerName, InvoiceRow.Item("QBListID").ToString().Trim()) Then
-                    bIsCustomerMapped = True
+                If Not IsCustomerFound(sInvoiceCustomerName, InvoiceRow.Item("QBListID").ToString().Trim()) Then
+                    bMapCustomer = True
                 End If
             End If
 
-            If bIsCustomerMapped Then
+            If bMapCustomer Then
                 CustomerMappingForm = New frmCustMapping
-                CustomerMappingForm.FileTracCustomerName = sInvoiceCUtomerName
+                CustomerMappingForm.FileTracCustomerName = sInvoiceCustomerName
                 CustomerMappingForm.objQuickBooks = Me
                 CustomerMappingForm.ShowDialog()
 
                 ' Cancelling stops before anything is sent to QuickBooks.
                 If CustomerMappingForm.IsCancelClicked Then
-                    RaiseEvent Errors("User has cancelled to add customer '" & sInvoiceCUtomerName & "'", "UpdateInvoice")
+                    RaiseEvent Errors("User has cancelled to add customer '" & sInvoiceCustomerName & "'", "UpdateInvoice")
                     Return False
 
                 End If
@@ -78,14 +75,14 @@ Partial Public Class clsQuickBooks
 
                 ElseIf CustomerMappingForm.IsCustomerAdded Then
                     'Add customer to quickbooks.
-                    If IsCustomerFound(sInvoiceCUtomerName) Then
+                    If IsCustomerFound(sInvoiceCustomerName) Then
                         ' Both branches take msCustTxnID right after the lookup or add that
                         ' precedes them.
                         sCustListTxnID = msCustTxnID
 
                     Else
                         'Add customer
-                        If Not AddCustomer(sInvoiceCUtomerName, InvoiceRow("CompanyAddr1").ToString(), InvoiceRow("CompanyAddr2").ToString(), InvoiceRow("CompanyCity").ToString(), _
+                        If Not AddCustomer(sInvoiceCustomerName, InvoiceRow("CompanyAddr1").ToString(), InvoiceRow("CompanyAddr2").ToString(), InvoiceRow("CompanyCity").ToString(), _
                                                      InvoiceRow("CompanyState").ToString(), InvoiceRow("CompanyZIP").ToString()) Then
                             Return False
                         End If
@@ -114,8 +111,8 @@ Partial Public Class clsQuickBooks
 
             'Adding job to customer
             If My.Settings.UseCustomerJob AndAlso Not InvoiceRow.IsNull("InvoiceNumber") Then
-                If Not IsJobFound(InvoiceRow.Item("InvoiceNumber"), sInvoiceCUtomerName, sCustListTxnID.Trim()) Then
-                    If Not AddJob(InvoiceRow.Item("InvoiceNumber"), sCustListTxnID, sInvoiceCUtomerName, InvoiceRow.Item("CompanyAddr1").ToString(), InvoiceRow("CompanyAddr2").ToString(), _
+                If Not IsJobFound(InvoiceRow.Item("InvoiceNumber"), sInvoiceCustomerName, sCustListTxnID.Trim()) Then
+                    If Not AddJob(InvoiceRow.Item("InvoiceNumber"), sCustListTxnID, sInvoiceCustomerName, InvoiceRow.Item("CompanyAddr1").ToString(), InvoiceRow("CompanyAddr2").ToString(), _
                                  InvoiceRow("CompanyCity").ToString(), InvoiceRow("CompanyState").ToString(), InvoiceRow("CompanyZIP").ToString()) Then
                         Return False
                     End If
@@ -158,7 +155,7 @@ Partial Public Class clsQuickBooks
 
                     ' The class is the first two characters, e.g. "AB1234" gives "AB". A number
                     ' shorter than two characters throws and ends in the outer Catch.
-                    sClassID = (InvoiceRow.Item("InvoiceNumber")).ToString().Substring(0, 2)
+                    sClassID = InvoiceRow.Item("InvoiceNumber").ToString().Substring(0, 2)
 
                     If sClassID <> "" Then
                         If Not IsClassFound(sClassID) Then
@@ -172,19 +169,19 @@ Partial Public Class clsQuickBooks
 
             ' Each item is looked up first and added only when missing. A failed add returns False
             ' without raising Errors.
-            If Not IsItemFound(sLineDesc) AndAlso Not AddServiceItem(sLineDesc, sLineDesc) Then
+            If Not IsItemFound(sServiceItemName) AndAlso Not AddServiceItem(sServiceItemName, sServiceItemName) Then
                 Return False
             End If
 
             ' msItemTxnID is read straight after each lookup or add, because the next lookup
             ' overwrites it. Keep this order.
-            sServiceItemAccount = msItemTxnID
+            sServiceItemListID = msItemTxnID
 
-            If Not IsItemFound(sTaxCodeOnInvoice) AndAlso Not AddServiceItem(sTaxCodeOnInvoice, sLineDescUS) Then
+            If Not IsItemFound(sMileageItemName) AndAlso Not AddServiceItem(sMileageItemName, sMileageItemDesc) Then
                 Return False
             End If
 
-            sTaxCodeOnInvoiceLine = msItemTxnID
+            sMileageItemListID = msItemTxnID
 
             If Not InvoiceRow.IsNull("ClaimFileID") Then
                 sQBClaimFileID = InvoiceRow.Item("ClaimFileID")
@@ -204,19 +201,19 @@ Partial Public Class clsQuickBooks
             ' Only one request is appended, so roeContinue does not change which response is read.
             MsgRq.Attributes.OnError = ENRqOnError.roeContinue
 
-            InvoiceAddMod = MsgRq.AppendInvoiceModRq()
+            InvoiceMod = MsgRq.AppendInvoiceModRq()
 
-            InvoiceAddMod.TxnID.SetValue(InvoiceRow.Item("QBTxnID"))
+            InvoiceMod.TxnID.SetValue(InvoiceRow.Item("QBTxnID"))
             ' The EditSequence must equal the invoice's current one in QuickBooks, or the mod is
             ' rejected as stale.
-            InvoiceAddMod.EditSequence.SetValue(EditSequence)
+            InvoiceMod.EditSequence.SetValue(EditSequence)
 
             ' When a job exists, the invoice is assigned to the job instead of its parent
             ' customer.
             If My.Settings.UseCustomerJob AndAlso Not String.IsNullOrEmpty(sJobListTxnID) Then
-                InvoiceAddMod.CustomerRef.ListID.SetValue(sJobListTxnID.Trim())
+                InvoiceMod.CustomerRef.ListID.SetValue(sJobListTxnID.Trim())
             Else
-                InvoiceAddMod.CustomerRef.ListID.SetValue(sCustListTxnID.Trim())
+                InvoiceMod.CustomerRef.ListID.SetValue(sCustListTxnID.Trim())
             End If
 
             ' The reference number keeps the last 11 characters, e.g. a 15-character ID drops its
@@ -225,10 +222,10 @@ Partial Public Class clsQuickBooks
             If Not String.IsNullOrEmpty(sRefNumber) AndAlso sRefNumber.Length > 11 Then
                 sRefNumber = sRefNumber.Substring(sRefNumber.Length - 11, 11)
             End If
-            InvoiceAddMod.RefNumber.SetValue(sRefNumber)
-            InvoiceAddMod.TxnDate.SetValue(CDate(InvoiceRow.Item("InvoiceDate")))
+            InvoiceMod.RefNumber.SetValue(sRefNumber)
+            InvoiceMod.TxnDate.SetValue(CDate(InvoiceRow.Item("InvoiceDate")))
 
-            InvoiceAddMod.PONumber.SetValue(sQBClaimFileID)
+            InvoiceMod.PONumber.SetValue(sQBClaimFileID)
 
             Try
                 If Not InvoiceRow.Item("taxAuto") Is Nothing AndAlso _
@@ -242,13 +239,13 @@ Partial Public Class clsQuickBooks
 
             End Try
 
-            InvoiceAddMod.Memo.SetValue(GetMemoValue(InvoiceRow))
+            InvoiceMod.Memo.SetValue(GetMemoValue(InvoiceRow))
 
             If My.Settings.UseFileCodeAsClassCode Then
 
                 If sClassID.Trim() <> "" Then
                     '***Quickbooks Classes***
-                    InvoiceAddMod.ClassRef.FullName.SetValue(sClassID)
+                    InvoiceMod.ClassRef.FullName.SetValue(sClassID)
 
                 End If
 
@@ -256,13 +253,13 @@ Partial Public Class clsQuickBooks
             'Sales rep ListID from quickbooks
             If blnFoundSalesRep Then
 
-                InvoiceAddMod.SalesRepRef.ListID.SetValue(msRepListID)
+                InvoiceMod.SalesRepRef.ListID.SetValue(msRepListID)
             End If
 
             If (Not InvoiceRow.IsNull("LossState")) AndAlso (Not String.IsNullOrEmpty(InvoiceRow.Item("LossState").ToString().Trim())) Then
                 ' The loss state's text is used as the full name of the sales tax item, so a
                 ' matching item must exist in QuickBooks.
-                InvoiceAddMod.ItemSalesTaxRef.FullName.SetValue(InvoiceRow.Item("LossState"))
+                InvoiceMod.ItemSalesTaxRef.FullName.SetValue(InvoiceRow.Item("LossState"))
             End If
 
             ' Invoice detail amount and qty totals for "Expense" lines and for all other lines
@@ -286,47 +283,47 @@ Partial Public Class clsQuickBooks
             Next
 
             ' Combine insured name and claim number for the STANDARD line description
-            Dim sMemo As String = String.Empty
+            Dim sItemDesc As String = String.Empty
             If Not InvoiceRow.IsNull("insuredName") Then
-                sMemo = InvoiceRow.Item("insuredName").ToString
+                sItemDesc = InvoiceRow.Item("insuredName").ToString
             End If
             If Not InvoiceRow.IsNull("companyFileID") Then
-                sMemo = sMemo & " CLAIM#: " & InvoiceRow.Item("companyFileID").ToString
+                sItemDesc = sItemDesc & " CLAIM#: " & InvoiceRow.Item("companyFileID").ToString
             End If
 
             ' Add Account Item STANDARD totals
             If (TaxableQty <> 0) Or (ExTaxableSubTotal <> 0) Then
 
                 'add line to invoice 
-                InvoiceLineAddMod = InvoiceAddMod.ORInvoiceLineModList.Append().InvoiceLineMod
+                InvoiceLineMod = InvoiceMod.ORInvoiceLineModList.Append().InvoiceLineMod
 
                 ' A TxnLineID of -1 makes QuickBooks add a new line. When a mod includes any
                 ' lines, existing lines left out are removed, so the invoice ends up with only
                 ' these one or two lines.
-                InvoiceLineAddMod.TxnLineID.SetValue(-1)
-                InvoiceLineAddMod.ItemRef.ListID.SetValue(sServiceItemAccount)
-                InvoiceLineAddMod.Desc.SetValue(sMemo)
+                InvoiceLineMod.TxnLineID.SetValue(-1)
+                InvoiceLineMod.ItemRef.ListID.SetValue(sServiceItemListID)
+                InvoiceLineMod.Desc.SetValue(sItemDesc)
                 ' The totals are Double sums, so they are rounded to two places before sending,
                 ' e.g. 0.1 + 0.2 is sent as 0.3.
-                InvoiceLineAddMod.Quantity.SetValue(System.Math.Round(TaxableQty, 2))
-                InvoiceLineAddMod.Amount.SetValue(System.Math.Round(ExTaxableSubTotal, 2))
+                InvoiceLineMod.Quantity.SetValue(System.Math.Round(TaxableQty, 2))
+                InvoiceLineMod.Amount.SetValue(System.Math.Round(ExTaxableSubTotal, 2))
                 ' "Tax" and "Non" must be sales tax codes that exist in the QuickBooks company
                 ' file.
-                InvoiceLineAddMod.SalesTaxCodeRef.FullName.SetValue("Tax")
+                InvoiceLineMod.SalesTaxCodeRef.FullName.SetValue("Tax")
             End If
 
             ' Add Account Item MILEAGE AND OTHER totals
             If (ExpenseQty <> 0) Or (ExExpenseSubTotal <> 0) Then
 
                 'add line to invoice 
-                InvoiceLineAddMod = InvoiceAddMod.ORInvoiceLineModList.Append().InvoiceLineMod
+                InvoiceLineMod = InvoiceMod.ORInvoiceLineModList.Append().InvoiceLineMod
 
-                InvoiceLineAddMod.TxnLineID.SetValue(-1)
-                InvoiceLineAddMod.ItemRef.ListID.SetValue(sTaxCodeOnInvoiceLine)
-                InvoiceLineAddMod.Desc.SetValue(sLineDescUS)
-                InvoiceLineAddMod.Quantity.SetValue(System.Math.Round(ExpenseQty, 2))
-                InvoiceLineAddMod.Amount.SetValue(System.Math.Round(ExExpenseSubTotal, 2))
-                InvoiceLineAddMod.SalesTaxCodeRef.FullName.SetValue("Non")
+                InvoiceLineMod.TxnLineID.SetValue(-1)
+                InvoiceLineMod.ItemRef.ListID.SetValue(sMileageItemListID)
+                InvoiceLineMod.Desc.SetValue(sMileageItemDesc)
+                InvoiceLineMod.Quantity.SetValue(System.Math.Round(ExpenseQty, 2))
+                InvoiceLineMod.Amount.SetValue(System.Math.Round(ExExpenseSubTotal, 2))
+                InvoiceLineMod.SalesTaxCodeRef.FullName.SetValue("Non")
             End If
 
             responseMsgSet = sessMgr.DoRequests(MsgRq)
@@ -358,8 +355,8 @@ Partial Public Class clsQuickBooks
                 ' Both texts embed msTaxID as it was on entry and are compared trimmed and
                 ' case-insensitively. They must match QuickBooks' wording exactly to be treated as
                 ' sales tax being turned off.
-                If (String.Equals(Response.StatusMessage.Trim().ToUpper(), sInvLineDesc3140OnInvLine.Trim().ToUpper())) OrElse _
-                    String.Equals(Response.StatusMessage.Trim().ToUpper(), sInvLineDesc3140Custom.Trim().ToUpper()) Then
+                If (String.Equals(Response.StatusMessage.Trim().ToUpper(), sLineTaxError.Trim().ToUpper())) OrElse _
+                    String.Equals(Response.StatusMessage.Trim().ToUpper(), sInvoiceTaxError.Trim().ToUpper()) Then
                     MessageBox.Show("QB utility is unable to export taxable invoices to QB, since tax settings are off for this QB company file." & vbCrLf & _
                                     "Please turn it on in order to export taxable invoices in QB." & vbCrLf & _
                                     "(To turn it on Goto QB -> Edit -> Preferences… -> Sales Tax -> Company Preferences menu option).", _
