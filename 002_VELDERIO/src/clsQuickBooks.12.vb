@@ -262,10 +262,10 @@ Partial Public Class clsQuickBooks
 
     ''' <summary>
     ''' Looks up the stored payment by its QBTxnID. It returns True when QuickBooks has that TxnID.
-    ''' IsEqual tells whether date, check number and amount still match. EditSquence returns the
+    ''' IsEqual tells whether date, check number and amount still match. EditSequence returns the
     ''' value UpdatePaymentDetails needs.
     ''' </summary>
-    Public Function IsPaymentDetailsFound(ByVal InvPaymentRow As DataRow, ByRef IsEqual As Boolean, ByRef EditSquence As String) As Boolean
+    Public Function IsPaymentDetailsFound(ByVal InvPaymentRow As DataRow, ByRef IsEqual As Boolean, ByRef EditSequence As String) As Boolean
 
         Dim bFound As Boolean = False
         Dim iTxnCount As Integer = 0
@@ -286,7 +286,7 @@ Partial Public Class clsQuickBooks
         sTxnID = InvPaymentRow("QBTxnID") & ""
 
         IsEqual = False
-        EditSquence = Nothing
+        EditSequence = Nothing
 
         Dim InvPayQ As IReceivePaymentQuery
         Dim ReceivePaymentRetList As IReceivePaymentRetList
@@ -314,9 +314,9 @@ Partial Public Class clsQuickBooks
                     If (ReceivePaymentRetList.GetAt(iTxnCount).TxnID.GetValue().ToUpper().Trim() = sTxnID.ToUpper().Trim()) Then
                         bFound = True
                         Try
-                            EditSquence = ReceivePaymentRetList.GetAt(iTxnCount).EditSequence.GetValue() + ""
+                            EditSequence = ReceivePaymentRetList.GetAt(iTxnCount).EditSequence.GetValue() + ""
                         Catch exRefNo As Exception
-                            EditSquence = Nothing
+                            EditSequence = Nothing
                         End Try
 
                         Try

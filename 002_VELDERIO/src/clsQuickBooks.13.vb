@@ -340,8 +340,7 @@ Partial Public Class clsQuickBooks
             MsgRq.Attributes.OnError = ENRqOnError.roeStop
 
             'Building the request 
-            Dim customerRq As IClassQuery
-            customerRq = MsgRq.AppendClassQueryRq()
+            MsgRq.AppendClassQueryRq()
 
             'Response msg set
             responseMsgSet = sessMgr.DoRequests(MsgRq)
@@ -351,18 +350,18 @@ Partial Public Class clsQuickBooks
             If Response.StatusCode = ENQBStatusCode.qbsOK Then
 
                 'Temporary object for response list
-                Dim customerRetList As IClassRetList
-                customerRetList = Response.Detail
+                Dim classRetList As IClassRetList
+                classRetList = Response.Detail
 
-                If customerRetList Is Nothing Then Exit Try
+                If classRetList Is Nothing Then Exit Try
 
                 'Fill the objCustomers object
                 objCustomers = New clsQBCustomers
-                For index As Integer = 0 To customerRetList.Count - 1
-                    customerRetList.GetAt(index).Type.GetValue()
+                For index As Integer = 0 To classRetList.Count - 1
+                    classRetList.GetAt(index).Type.GetValue()
                     objCustomer = New clsQBCustomer
-                    objCustomer.ListID = customerRetList.GetAt(index).ListID.GetValue
-                    objCustomer.Name = customerRetList.GetAt(index).Name.GetValue
+                    objCustomer.ListID = classRetList.GetAt(index).ListID.GetValue
+                    objCustomer.Name = classRetList.GetAt(index).Name.GetValue
                     objCustomers.Add(objCustomer)
                 Next
 
@@ -379,20 +378,20 @@ Partial Public Class clsQuickBooks
     ''' <summary>
     ''' The combo is cleared before filling, so a failed load leaves it empty rather than stale.
     ''' </summary>
-    Public Sub FillClassCodeList(ByRef CustomerComboBox As ComboBox)
+    Public Sub FillClassCodeList(ByRef ClassComboBox As ComboBox)
         Dim objCustomers As clsQBCustomers
         Dim objCustomer As clsQBCustomer
         Try
             objCustomers = GetClasscodes()
-            CustomerComboBox.Items.Clear()
+            ClassComboBox.Items.Clear()
             If objCustomers IsNot Nothing Then
                 For index As Integer = 0 To objCustomers.Count - 1
                     objCustomer = objCustomers.Item(index)
-                    CustomerComboBox.Items.Add(objCustomer)
+                    ClassComboBox.Items.Add(objCustomer)
                 Next
-                If CustomerComboBox.Items.Count > 0 Then
-                    CustomerComboBox.ValueMember = "ListID"
-                    CustomerComboBox.DisplayMember = "Name"
+                If ClassComboBox.Items.Count > 0 Then
+                    ClassComboBox.ValueMember = "ListID"
+                    ClassComboBox.DisplayMember = "Name"
                 End If
             End If
         Catch ex As Exception
@@ -467,7 +466,7 @@ Partial Public Class clsQuickBooks
         Return bJobFound
     End Function
 
-    '/* CreateJob */
+    '/* AddJob */
     Function AddJob(ByVal JobName As String, ByVal ParentCustListID As String, ByVal ParentCustName As String, _
                     ByVal Address1 As String, ByVal Address2 As String, ByVal City As String, ByVal State As String, ByVal ZIP As String) As Boolean
 

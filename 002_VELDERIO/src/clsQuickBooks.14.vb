@@ -334,8 +334,8 @@ Partial Public Class clsQuickBooks
                 If (Response Is Nothing) Or (Response.Type Is Nothing) Then Exit Sub
                 If (Response.Detail Is Nothing) Or (Response.Detail.Type Is Nothing) Then Exit Sub
 
-                ResponseType = CType(Response.Type.GetValue(), ENResponseType)
-                ObjType = CType(Response.Detail.Type.GetValue, ENObjectType)
+                ResponseType = Response.Type.GetValue()
+                ObjType = Response.Detail.Type.GetValue
 
                 ' The list is used only when the response is a service-item query and its detail
                 ' holds service items. Anything else leaves the combo box empty.
@@ -425,8 +425,8 @@ Partial Public Class clsQuickBooks
                 If (Response Is Nothing) Or (Response.Type Is Nothing) Then Exit Sub
                 If (Response.Detail Is Nothing) Or (Response.Detail.Type Is Nothing) Then Exit Sub
 
-                ResponseType = CType(Response.Type.GetValue(), ENResponseType)
-                ObjType = CType(Response.Detail.Type.GetValue, ENObjectType)
+                ResponseType = Response.Type.GetValue()
+                ObjType = Response.Detail.Type.GetValue
 
                 If ResponseType = ENResponseType.rtAccountQueryRs And ObjType = ENObjectType.otAccountRetList Then
 
@@ -479,7 +479,6 @@ Partial Public Class clsQuickBooks
     Public Overridable Function IsClassFound(ByVal Name As String) As Boolean
         Dim intCount As Integer
         Dim isClassExist As Boolean = False
-        Dim ClassRet As IClassRet
         Dim ClassRetList As IClassRetList
 
         ' Cleared first so that a miss never leaves a stale class ListID.

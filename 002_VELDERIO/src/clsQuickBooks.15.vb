@@ -13,8 +13,6 @@ Partial Public Class clsQuickBooks
 
         Dim retCheckTxnID As String = Nothing
 
-        Dim bResponse As Boolean = False
-
         Try
             ' Clear any existing requests set in session, then create the new request set.
             MsgRq.ClearRequests()
@@ -56,18 +54,15 @@ Partial Public Class clsQuickBooks
             If Response.StatusCode = ENQBStatusCode.qbsOK Then
                 Dim retCheck As ICheckRet = Response.Detail
                 retCheckTxnID = retCheck.TxnID.GetValue()
-                bResponse = True
 
                 RaiseEvent WriteLog("Check '" & Chequeno & "' added successfully.")
                 WriteReportFile("Check '" & Chequeno & "' added successfully." & NewLine)
 
             Else
-                bResponse = False
                 RaiseEvent Errors("While exporting Check '" & Chequeno & "'..." & NewLineWithTab() & Response.StatusMessage, "AddCheck")
             End If
 
         Catch ex As Exception
-            bResponse = False
             RaiseEvent Errors("While exporting Check '" & Chequeno & "'..." & NewLineWithTab() & ex.Message, "AddCheck")
         End Try
 
@@ -173,7 +168,6 @@ Partial Public Class clsQuickBooks
     ''' detail, or the call throws.
     ''' </summary>
     Public Function AddVendor(ByVal vendorname As String) As String
-        Dim bRrsponse As Boolean = False
         Dim ListId As String = Nothing
         Try
 
@@ -201,17 +195,14 @@ Partial Public Class clsQuickBooks
                 ' Exit Try goes straight to the Return with ListId still Nothing.
                 If vendorRet Is Nothing Then Exit Try
                 ListId = vendorRet.ListID.GetValue
-                bRrsponse = True
                 RaiseEvent WriteLog("Vendor '" & vendorname & "' added successfully.")
                 WriteReportFile("Vendor '" & vendorname & "' added successfully." & NewLine)
             Else
-                bRrsponse = False
                 RaiseEvent Errors("While Adding Vendor '" & vendorname & "'..." & NewLineWithTab() & Response.StatusMessage, "AddVendor")
                 Exit Try
             End If
 
         Catch ex As Exception
-            bRrsponse = False
             RaiseEvent Errors("While Adding Vendor '" & vendorname & "'..." & NewLineWithTab() & ex.Message, "AddVendor")
 
         End Try
@@ -229,8 +220,6 @@ Partial Public Class clsQuickBooks
     Public Sub AddChequeDetail(ByVal ChequeRow As DataRow)
         Dim dr_transaction As DataRow
 
-        Dim ds_objectmapped As New DataSet
-        Dim wsObjectmapped As New VELDERIOWebService.VELDERIOService
         Dim strExpenseAcctId As String
         Dim strQBVendorListID, retTxnID As String
         Try
@@ -331,7 +320,7 @@ Partial Public Class clsQuickBooks
     ''' <param name="TxnID">This holds the TxnID for the Cheque. This is required for deleting the cheque from QB.</param>
     ''' <returns>True if the cheque was deleted successfully</returns>
     Public Function DeleteCheque(ByVal chequeno As String, ByVal TxnID As String) As Object
-        Dim bRrsponse As Boolean = False
+        Dim bResponse As Boolean = False
 
 
         Try
@@ -343,12 +332,12 @@ Partial Public Class clsQuickBooks
             MsgRq.Attributes.OnError = ENRqOnError.roeContinue
 
             ' Create a request for an object that needs to be Deleted.
-            Dim custDel As ITxnDel = MsgRq.AppendTxnDelRq
+            Dim checkDel As ITxnDel = MsgRq.AppendTxnDelRq
 
             ' Make the request to QuickBooks.after setting the required fields.
-            custDel.TxnDelType.SetValue(ENTxnDelType.tdtCheck)
+            checkDel.TxnDelType.SetValue(ENTxnDelType.tdtCheck)
             ' Trim removes any padding around a stored TxnID.
-            custDel.TxnID.SetValue(TxnID.Trim())
+            checkDel.TxnID.SetValue(TxnID.Trim())
 
             Try
                 responseMsgSet = sessMgr.DoRequests(MsgRq)
@@ -369,19 +358,19 @@ Partial Public Class clsQuickBooks
 
             If Response.StatusCode = ENQBStatusCode.qbsOK Then
                 RaiseEvent WriteLog("Check: " & chequeno & " deleted successfully.")
-                bRrsponse = True
+                bResponse = True
             ElseIf Response.StatusCode = 3120 Then
-                bRrsponse = True
+                bResponse = True
             Else
                 RaiseEvent Errors("While deleting Check: '" & chequeno & "'" & NewLineWithTab() & Response.StatusMessage, "DeleteCheck")
-                bRrsponse = False
+                bResponse = False
             End If
 
         Catch ex As Exception
             RaiseEvent Errors("While deleting Check: '" & chequeno & "'" & NewLineWithTab() & ex.Message, "DeleteCheck")
-            bRrsponse = False
+            bResponse = False
         End Try
-        Return bRrsponse
+        Return bResponse
     End Function
 
     ''' <summary>
@@ -502,8 +491,6 @@ Partial Public Class clsQuickBooks
 
 
         Dim bResponse As Boolean = False
-        bAddVendor = False
-        Dim bVendorFound As Boolean = False
         msBillTxnID = Nothing
         Dim Memo As String
         Try

@@ -10,13 +10,11 @@ Partial Public Class clsQuickBooks
         Dim sNote As String = ""
         Dim bBillExported As Boolean = False
         Dim bNewVendor As Boolean = False
-        Dim bNewVendorAdded As Boolean = False
 
         ' Reset the IDs from any earlier row, so a missing payment is recorded as Nothing rather
         ' than a stale TxnID.
         msBillTxnID = Nothing
         msPaymentBillTxnID = Nothing
-        Dim sError As String = Nothing
 
         Try
 
@@ -221,15 +219,15 @@ Partial Public Class clsQuickBooks
     End Function
     Public Sub AddPayoutBillsToExportedBillList(ByVal PayoutID As Integer, ByVal QBTxnID As String, ByVal QBPayTxnID As String)
 
-        Dim objclsInvoices As New clsBills
-        objclsInvoices.ReportID = PayoutID
-        objclsInvoices.QBTxnID = QBTxnID
-        objclsInvoices.QBPayTxnID = QBPayTxnID
+        Dim objBill As New clsBills
+        objBill.ReportID = PayoutID
+        objBill.QBTxnID = QBTxnID
+        objBill.QBPayTxnID = QBPayTxnID
 
         If alAddedBillList Is Nothing Then
             alAddedBillList = New ArrayList
         End If
-        alAddedBillList.Add(objclsInvoices)
+        alAddedBillList.Add(objBill)
 
     End Sub
 
@@ -238,14 +236,14 @@ Partial Public Class clsQuickBooks
     ''' QBPayTxnID is left unset, so these rows carry no payment TxnID in GetExportedBillList.
     ''' </summary>
     Protected Sub AddBillsToExportedBillList(ByVal ReportID As Integer, ByVal QBInvTxnID As String)
-        Dim objclsInvoices As New clsBills
-        objclsInvoices.ReportID = ReportID
-        objclsInvoices.QBTxnID = QBInvTxnID
+        Dim objBill As New clsBills
+        objBill.ReportID = ReportID
+        objBill.QBTxnID = QBInvTxnID
 
         If alAddedBillList Is Nothing Then
             alAddedBillList = New ArrayList
         End If
-        alAddedBillList.Add(objclsInvoices)
+        alAddedBillList.Add(objBill)
 
     End Sub
 
@@ -395,13 +393,13 @@ Partial Public Class clsQuickBooks
             With alAddedBillList
                 For i As Integer = 0 To .Count - 1
                     Dim dr As DataRow
-                    Dim objclsInvoices As clsBills
-                    objclsInvoices = .Item(i)
+                    Dim objBill As clsBills
+                    objBill = .Item(i)
                     dr = dt.NewRow
 
-                    dr("LogID") = objclsInvoices.ReportID
-                    dr("QBTxnID") = objclsInvoices.QBTxnID
-                    dr("QBPayTxnID") = objclsInvoices.QBPayTxnID
+                    dr("LogID") = objBill.ReportID
+                    dr("QBTxnID") = objBill.QBTxnID
+                    dr("QBPayTxnID") = objBill.QBPayTxnID
 
                     dt.Rows.Add(dr)
                 Next

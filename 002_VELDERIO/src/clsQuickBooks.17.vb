@@ -5,18 +5,6 @@ Imports VELDERIO.clsQBCustomer
 
 Partial Public Class clsQuickBooks
 
-    'QuickBooks Request set object
-
-    'QuickBooks Response object
-
-    'QuickBooks Response set object
-
-    ' Class ListID mapped to Class Code
-
-    ' QuickBooks Class List
-
-    ' Contains Payment Failed Invoice Details
-
 #Region " Events "
     Public Delegate Sub ErrorsEventHandler(ByVal ErrMessage As String, ByVal ErrSource As String)
     Public Delegate Sub WriteLogEventHandler(ByVal sMessage As String)

@@ -75,8 +75,8 @@ Public Class clsQuickBooksOE
         Dim bIsError As Boolean
         Dim bExportInvoice As Boolean = False
         Dim row As System.Data.DataRow
-        Dim sInvoiceNumber As String = "", nColCount As Integer, nCount As Integer, sRefNumber As String = ""
-        Dim sClassName As String = "", sCustomerID As String = "", sClassListID As String = ""
+        Dim sInvoiceNumber As String = "", nCount As Integer
+        Dim sClassName As String = "", sCustomerID As String = ""
         Dim sMsg As String = ""
 
         Try
@@ -135,19 +135,19 @@ Public Class clsQuickBooksOE
                 Try
                     ' The class name is the first two characters of InvoiceNumber, so "AB1234"
                     ' gives "AB". A shorter number makes Substring throw. The inner Catch then
-                    ' clears sRefNumber, and the invoice is posted without a class.
-                    sRefNumber = InvoiceRow("InvoiceNumber").ToString.Substring(0, 2)
-                    If sRefNumber <> "" Then
-                        If IsClassFound(sRefNumber) = False Then
-                            If AddClass(sRefNumber) = False Then
+                    ' clears sClassName, and the invoice is posted without a class.
+                    sClassName = InvoiceRow("InvoiceNumber").ToString.Substring(0, 2)
+                    If sClassName <> "" Then
+                        If IsClassFound(sClassName) = False Then
+                            If AddClass(sClassName) = False Then
                                 ' If the class cannot be created, the invoice still goes out, just
                                 ' without a ClassRef.
-                                sRefNumber = ""
+                                sClassName = ""
                             End If
                         End If
                     End If
                 Catch ex As Exception
-                    sRefNumber = ""
+                    sClassName = ""
                 End Try
             End If
 
@@ -178,8 +178,8 @@ Public Class clsQuickBooksOE
             InvoiceAddRq.CustomerRef.ListID.SetValue(sCustomerID)
             InvoiceAddRq.RefNumber.SetValue(sInvoiceNumber)
             InvoiceAddRq.TxnDate.SetValue(InvoiceRow("InvoiceDate"))
-            If sRefNumber.Trim <> "" Then
-                InvoiceAddRq.ClassRef.FullName.SetValue(sRefNumber)
+            If sClassName.Trim <> "" Then
+                InvoiceAddRq.ClassRef.FullName.SetValue(sClassName)
             End If
             Dim InvoiceLineAdd As IInvoiceLineAdd
             'The line item in QuickBooks is called a service item.
