@@ -19,7 +19,7 @@ Public Class frmBillList
     Private dtPayoutBills As DataTable
 #End Region
 
-    Private Sub frmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmBillList_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         objWS = New VELDERIOWebService.VELDERIOService
         Dim objquick As clsQuickBooks = Nothing
 
@@ -82,7 +82,7 @@ Public Class frmBillList
         InitMe()
     End Sub
 
-    Private Sub frmMain_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+    Private Sub frmBillList_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
         Try
             If rbBoth.Checked Then
                 ' The choice is saved here and read back by FillBills on the next load.
@@ -120,7 +120,7 @@ Public Class frmBillList
     End Sub
 
 
-    Private Sub btnShowInvoices_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnShowBills.Click
+    Private Sub btnShowBills_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnShowBills.Click
         Try
             FillBills()
         Catch ex As Exception
@@ -234,14 +234,14 @@ Public Class frmBillList
         ' are not handled here. It only collects ids and never opens QuickBooks.
         Dim objQuickBooks As clsQuickBooks
         Dim IsObjWsCreated As Boolean = False
-        Dim bIsFormFilled As Boolean = False
+        Dim bIsBillSelected As Boolean = False
         Try
             If MessageBox.Show("Selected bills will be removed from the export bill list." & General.NewLine & "Do you want to continue...", Me.Text, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
                 objQuickBooks = New clsQuickBooks
                 For i = 0 To dgInv.RowCount - 1
                     If Not dgInv.Rows(i).Cells("Sel").Value Is Nothing Then
                         If CBool(dgInv.Rows(i).Cells("Sel").Value) = True Then
-                            bIsFormFilled = True
+                            bIsBillSelected = True
                             lPayoutID = CLng(dgInv.Rows(i).Cells("payoutID").Value)
                             ' Appending "" turns DBNull into an empty string, so rows with no
                             ' QuickBooks ids are reported with "" rather than failing.
@@ -261,7 +261,7 @@ Public Class frmBillList
                         End If
                     End If
                 Next
-                If bIsFormFilled Then
+                If bIsBillSelected Then
                     ' A service object created here is released in Finally. One made in Load is
                     ' kept.
                     If objWS Is Nothing Then
@@ -437,9 +437,6 @@ Public Class frmBillList
             With dgInv.Columns("payoutID")
                 .Visible = False
             End With
-            With dgInv.Columns("QBTxnID")
-                .Visible = False
-            End With
             With dgInv.Columns("QBPayTxnID")
                 .Visible = False
             End With
@@ -452,45 +449,42 @@ Public Class frmBillList
     End Sub
 
     Private Sub ExportBills(ByVal iSelectedBillCount As Integer)
-        Dim iCustIndx As Integer
+        Dim iRowIdx As Integer
         Dim iBillSlno As Integer = 0
         Dim sExpAccount As String
         Dim sBankAccount As String
-        Dim objqb As clsBillDetails
         Dim objRow As DataGridViewRow
 
         ' SelectedValue is the ListId column, not the display name.
         sExpAccount = cmbAcc.SelectedValue
         sBankAccount = cmbBankAcct.SelectedValue
 
-        objqb = New clsBillDetails 'Create Common Object For Bill
-
-        For iCustIndx = 0 To dgInv.RowCount - 1
-            If Not dgInv.Rows(iCustIndx).Cells("Sel").Value Is Nothing Then
-                If CBool(dgInv.Rows(iCustIndx).Cells("Sel").Value) Then
+        For iRowIdx = 0 To dgInv.RowCount - 1
+            If Not dgInv.Rows(iRowIdx).Cells("Sel").Value Is Nothing Then
+                If CBool(dgInv.Rows(iRowIdx).Cells("Sel").Value) Then
                     Try
                         ' The status shows the current index out of the selected count, starting
                         ' from 0.
                         General.ShowStatus("Exporting bills...", iSelectedBillCount, iBillSlno)
                         General.WriteLog("---")
 
-                        objRow = dgInv.Rows(iCustIndx)
+                        objRow = dgInv.Rows(iRowIdx)
 
                         ' A missing QBTxnID, whether DBNull or Nothing, marks a payout that has
                         ' never been exported, so it is added directly.
-                        If dgInv.Rows(iCustIndx).Cells("QBTxnID").Value Is DBNull.Value OrElse dgInv.Rows(iCustIndx).Cells("QBTxnID").Value Is Nothing Then
+                        If dgInv.Rows(iRowIdx).Cells("QBTxnID").Value Is DBNull.Value OrElse dgInv.Rows(iRowIdx).Cells("QBTxnID").Value Is Nothing Then
                             objQuickBooks.AddPayoutBill(objRow, sExpAccount, sBankAccount)
                         Else
                             ' A bill that already has a QuickBooks id is replaced, not added
                             ' again. Its payment, if one is recorded, is deleted first. A failed
                             ' payment delete is only logged, and the bill delete still runs.
-                            If Not (dgInv.Rows(iCustIndx).Cells("QBPayTxnID").Value Is DBNull.Value OrElse dgInv.Rows(iCustIndx).Cells("QBPayTxnID").Value Is Nothing) AndAlso Not objQuickBooks.DelBillPayment(dgInv.Rows(iCustIndx).Cells("PayoutID").Value, dgInv.Rows(iCustIndx).Cells("QBPayTxnID").Value) Then
-                                General.WriteLog("Failed to delete bill payment '" & dgInv.Rows(iCustIndx).Cells("PayoutID").Value & ".")
+                            If Not (dgInv.Rows(iRowIdx).Cells("QBPayTxnID").Value Is DBNull.Value OrElse dgInv.Rows(iRowIdx).Cells("QBPayTxnID").Value Is Nothing) AndAlso Not objQuickBooks.DelBillPayment(dgInv.Rows(iRowIdx).Cells("PayoutID").Value, dgInv.Rows(iRowIdx).Cells("QBPayTxnID").Value) Then
+                                General.WriteLog("Failed to delete bill payment '" & dgInv.Rows(iRowIdx).Cells("PayoutID").Value & ".")
                             End If
                             ' The bill is re-added only when the old one was deleted, so a failed
                             ' delete never leaves two copies of the same payout in QuickBooks.
-                            If Not objQuickBooks.DelPayoutBill(dgInv.Rows(iCustIndx).Cells("PayoutID").Value, dgInv.Rows(iCustIndx).Cells("QBTxnID").Value) Then
-                                General.WriteLog("Failed to delete Bill '" & dgInv.Rows(iCustIndx).Cells("PayoutID").Value & ".")
+                            If Not objQuickBooks.DelPayoutBill(dgInv.Rows(iRowIdx).Cells("PayoutID").Value, dgInv.Rows(iRowIdx).Cells("QBTxnID").Value) Then
+                                General.WriteLog("Failed to delete Bill '" & dgInv.Rows(iRowIdx).Cells("PayoutID").Value & ".")
                             Else
                                 objQuickBooks.AddPayoutBill(objRow, sExpAccount, sBankAccount)
                             End If

@@ -117,7 +117,7 @@ Public Class frmCheckList
     Private Sub btnExportToQB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExportToQB.Click
         Dim chk As Integer = 0
         Dim i As Integer
-        Dim ExportedInvoices As New DataSet
+        Dim ExportedChecks As DataSet
         Dim ws As New VELDERIOWebService.VELDERIOService
         Dim ErrorCount As Integer = 0
 
@@ -147,22 +147,21 @@ Public Class frmCheckList
                     Dim drv As DataRowView = CType(dr.DataBoundItem, DataRowView)
                     ' Rows with no bound DataRowView are skipped and never reach the export.
                     If drv IsNot Nothing Then
-                        Dim selectedRowView As System.Data.DataRow = drv.Row
-                        objQB.AddChequeDetail(selectedRowView)
+                        objQB.AddChequeDetail(drv.Row)
                     End If
                 End If
             Next
 
             ' Export checks in QuickBooks
-            ExportedInvoices = objQB.GetExportedCheckList
+            ExportedChecks = objQB.GetExportedCheckList
             ' Read the count only after GetExportedCheckList, because errors raised during the
             ' QuickBooks export add to it there.
             ErrorCount = objQB.ErrorCount
 
             ' Save checklist in FileTrac application database.
-            ws.SaveQBCheck(CompanyID, ExportedInvoices, UserName, Password, 0)
-            ws.SaveAccountmapping(CompanyID, ExportedInvoices, UserName, Password)
-            ws.SaveVendorMapping(CompanyID, ExportedInvoices, UserName, Password)
+            ws.SaveQBCheck(CompanyID, ExportedChecks, UserName, Password, 0)
+            ws.SaveAccountmapping(CompanyID, ExportedChecks, UserName, Password)
+            ws.SaveVendorMapping(CompanyID, ExportedChecks, UserName, Password)
 
             ' Give message about sucessful export.
             ' if any error occured, ask user whether to see error log or not.
@@ -210,8 +209,8 @@ Public Class frmCheckList
 
     Private Sub btnviewlog_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnviewlog.Click
         Try
-            Dim frmLogViewer As New frmLogViewer
-            frmLogViewer.Show()
+            Dim objLogViewer As New frmLogViewer
+            objLogViewer.Show()
         Catch ex As Exception
             MessageBox.Show("Error in loading log viewer..." & ex.Message, Me.Text)
         End Try
@@ -221,7 +220,7 @@ Public Class frmCheckList
         Dim chk As Integer
         Dim i As Integer
         Dim dtExportedChecks As New DataTable
-        Dim ExportedInvoices As New DataSet
+        Dim ExportedChecks As New DataSet
         Dim dtrow As DataRow
         Dim ws As New VELDERIOWebService.VELDERIOService
         Try
@@ -243,7 +242,7 @@ Public Class frmCheckList
             dtExportedChecks.Columns.Add("TransId", Type.GetType("System.String"))
             dtExportedChecks.AcceptChanges()
             dtExportedChecks.TableName = "dt_exportedcheck"
-            ExportedInvoices.Tables.Add(dtExportedChecks)
+            ExportedChecks.Tables.Add(dtExportedChecks)
 
             For i = 0 To dgChkList.Rows.Count - 1
                 If CBool(dgChkList.Rows(i).Cells("selectone").Value) Then
@@ -260,7 +259,7 @@ Public Class frmCheckList
             Next
 
             ' Save checklist in FileTrac application database.
-            ws.SaveQBCheck(CompanyID, ExportedInvoices, UserName, Password, 1)
+            ws.SaveQBCheck(CompanyID, ExportedChecks, UserName, Password, 1)
             ' Give message about sucessful export.
             MessageBox.Show("Check(s) marked as Exported", "Export Check")
 

@@ -90,7 +90,7 @@ Public Class frmClassMapping
     End Sub
 
     Private Sub btnMap_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMap.Click
-        Dim clsQBCust As clsQBCustomer
+        Dim oQBClass As clsQBCustomer
 
         If cmbQBCustName.Text.Trim = "" Then
             MessageBox.Show("Please, select QuickBooks Class Code.", Me.Text)
@@ -100,9 +100,9 @@ Public Class frmClassMapping
         ' The cast requires the list to hold clsQBCustomer items. If nothing is selected, the name
         ' and ID keep any values the caller set.
         If cmbQBCustName.SelectedItem IsNot Nothing Then
-            clsQBCust = CType(cmbQBCustName.SelectedItem, clsQBCustomer)
-            msQBClassListName = clsQBCust.Name
-            msQBClassListID = clsQBCust.ListID
+            oQBClass = CType(cmbQBCustName.SelectedItem, clsQBCustomer)
+            msQBClassListName = oQBClass.Name
+            msQBClassListID = oQBClass.ListID
         End If
 
         ' Exactly one of the three flags ends up True, so the caller can test any one of them.

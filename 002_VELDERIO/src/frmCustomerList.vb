@@ -6,7 +6,7 @@ Public Class frmCustomerList
         Try
             ' This branch only runs if Load did not reach its Finally. Errors while closing are
             ' ignored so the form still closes.
-            If objQuickBooks Is Nothing = False Then
+            If objQuickBooks IsNot Nothing Then
                 objQuickBooks.CloseQuickBooks()
                 objQuickBooks = Nothing
             End If
@@ -31,7 +31,7 @@ Public Class frmCustomerList
             Me.Cursor = Cursors.WaitCursor
             If objQuickBooks.OpenQuickBooks = True Then
                 Dim custs As clsQBCustomers = objQuickBooks.GetCustomers("", QBFC7Lib.ENMatchCriterion.mcContains)
-                If (custs Is Nothing = False AndAlso custs.Count > 0) Then
+                If custs IsNot Nothing AndAlso custs.Count > 0 Then
                     If custs.Count > 0 Then
                         ' The grid's last row is its empty row for new entries, which keeps no
                         ' value set in code, so one row is added per customer: 5 customers fill
@@ -149,7 +149,7 @@ Public Class frmCustomerList
         '---------------------------------------------------------------
         '###############################################################
         Dim rowNum As Integer
-        Dim oXLXs As Microsoft.Office.Interop.Excel.Range
+        Dim oCells As Microsoft.Office.Interop.Excel.Range
         Dim oXL As Microsoft.Office.Interop.Excel.Application
         Dim oWB As Microsoft.Office.Interop.Excel.Workbook
         Dim oSheet As Microsoft.Office.Interop.Excel.Worksheet
@@ -173,28 +173,28 @@ Public Class frmCustomerList
                     oSheet = oWB.Worksheets.Add
 
                     oSheet.Name = "QB Customer List"
-                    oXLXs = oSheet.Cells
+                    oCells = oSheet.Cells
                     'Here we set the header of the excel sheet
-                    oXLXs(1, 1) = "Customer Name"
+                    oCells(1, 1) = "Customer Name"
                     ' Bolding is cosmetic, so a failure here is ignored and the export continues.
                     Try
-                        oXLXs(1, 1).font.bold = True
+                        oCells(1, 1).font.bold = True
                     Catch ex As Exception
                     End Try
-                    oXLXs(1, 2) = "QB List ID"
+                    oCells(1, 2) = "QB List ID"
                     Try
-                        oXLXs(1, 2).font.bold = True
+                        oCells(1, 2).font.bold = True
                     Catch ex As Exception
                     End Try
                     'Here we write the data to the excel sheet
                     For rowNum = 0 To dgCustList.RowCount - 1
-                        oXLXs(rowNum + 2, 1) = dgCustList.Rows(rowNum).Cells(0).Value
-                        oXLXs(rowNum + 2, 2) = dgCustList.Rows(rowNum).Cells(1).Value
+                        oCells(rowNum + 2, 1) = dgCustList.Rows(rowNum).Cells(0).Value
+                        oCells(rowNum + 2, 2) = dgCustList.Rows(rowNum).Cells(1).Value
                     Next rowNum
 
                     ' A failed AutoFit is ignored so the workbook is still saved.
                     Try
-                        oXLXs.EntireColumn.AutoFit()
+                        oCells.EntireColumn.AutoFit()
                     Catch ex As Exception
                     End Try
 
@@ -210,7 +210,7 @@ Public Class frmCustomerList
             General.WriteLog("Error: While exporting QB Customer list to excel..." & General.NewLineWithTab & oex.Message & ", Source: ExportToExcel")
             MessageBox.Show("Error: While exporting QB Customer list to excel..." & General.NewLine & oex.Message, Me.Text, MessageBoxButtons.OK)
         Finally
-            oXLXs = Nothing
+            oCells = Nothing
             oSheet = Nothing
             oWB = Nothing
             oXL = Nothing

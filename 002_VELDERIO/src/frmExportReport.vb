@@ -45,7 +45,7 @@ Public Class frmExportReport
 
             ' When the filter box is hidden, both pickers keep today's date from above and are
             ' still passed to the service.
-            If General.DateFilter = 5 Then
+            If General.DateFilter = DateFilters.None Then
                 gbFilter.Visible = False
             Else
                 gbFilter.Visible = True
@@ -69,8 +69,6 @@ Public Class frmExportReport
 
         Try
             Me.Cursor = Cursors.WaitCursor()
-
-            ds = New DataSet
 
             objWebService = New VELDERIOWebService.VELDERIOService
             ds = objWebService.GetExportReportData(General.CompanyID, General.UserName, General.Password, dtpFromDate.Value, dtpToDate.Value, General.DateFilter)
@@ -113,7 +111,7 @@ Public Class frmExportReport
 
             sw.Write("Export report ")
             sw.Write(",")
-            sw.Write([Date].Now)
+            sw.Write(Date.Now)
             sw.Write(sw.NewLine)
             sw.Write(sw.NewLine)
 
@@ -141,7 +139,7 @@ Public Class frmExportReport
                         ' amounts 10.5 and 4.25 are written as $10.5 and $4.25 and give a total of
                         ' $14.75.
                         If iColumnCount = 2 Then ' Amount column
-                            sw.Write(Chr(36) & CDec(dr(iColumnCount).ToString()).ToString)
+                            sw.Write("$" & CDec(dr(iColumnCount).ToString()).ToString)
                             NetAmout += CDec(dr(iColumnCount).ToString())
                         ElseIf iColumnCount = 1 Then
                             ' Remove ',' from the field text
@@ -173,7 +171,7 @@ Public Class frmExportReport
             sw.Write(",")
             sw.Write("Total Amount ")
             sw.Write(",")
-            sw.Write(Chr(36) & NetAmout)
+            sw.Write("$" & NetAmout)
 
             sw.Write(sw.NewLine)
 

@@ -143,8 +143,6 @@ Public Class frmLogin
         Dim targetFile As String
         Dim packageFilePath As String
         Dim downloadURL As String = String.Empty
-        Dim Transactions As String = ""
-        Dim startPath As String = Application.StartupPath
         Try
             curVer = GetNumericVersion(Application.ProductVersion)
             webVer = GetNumericVersion(pWS.GetLatestVersion())
@@ -192,7 +190,6 @@ Public Class frmLogin
         Dim tokens() As String
 
         Dim fullVersion As String = String.Empty
-        tokens = Nothing
 
         If Not String.IsNullOrEmpty(pVersion) Then
             'Separate the versions to get each part

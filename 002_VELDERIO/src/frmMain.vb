@@ -72,10 +72,7 @@ Public Class frmMain
     End Sub
 
     Private Sub btnShowInvoices_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnShowInvoices.Click
-        Dim CurrentRow As Integer
         Dim nLatest As Integer = -1
-        Dim nOldest As Integer = -1
-        Dim nPage As Integer = -1
         Try
 
             If cmbLatestInvoices.SelectedItem IsNot Nothing AndAlso cmbLatestInvoices.SelectedItem IsNot DBNull.Value Then
@@ -297,7 +294,7 @@ Public Class frmMain
     ''' as "".
     ''' </summary>
     Private Sub btnMarkAsExported_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMarkAsExported.Click
-        Dim RowNo As DataRow
+        Dim InvHdrRow As DataRow
         Dim RowCount As Integer
         Dim InvoiceID As Int64
         Dim InvoiceNumber As String
@@ -336,29 +333,29 @@ Public Class frmMain
                     dsInv = objWS.GetInvoices(General.CompanyID, ExportedInvoiceList, General.UserName, General.Password)
 
                     If dsInv IsNot Nothing Then
-                        For Each RowNo In dsInv.Tables("InvHdr").Rows
-                            If RowNo.IsNull("InvoiceID") Then
+                        For Each InvHdrRow In dsInv.Tables("InvHdr").Rows
+                            If InvHdrRow.IsNull("InvoiceID") Then
                                 InvoiceID = -1
                             Else
-                                InvoiceID = CType(RowNo("InvoiceID"), Int64)
+                                InvoiceID = CType(InvHdrRow("InvoiceID"), Int64)
                             End If
 
-                            If RowNo.IsNull("InvoiceNumber") Then
+                            If InvHdrRow.IsNull("InvoiceNumber") Then
                                 InvoiceNumber = ""
                             Else
-                                InvoiceNumber = CType(RowNo("InvoiceNumber"), String)
+                                InvoiceNumber = CType(InvHdrRow("InvoiceNumber"), String)
                             End If
 
-                            If RowNo.IsNull("QBInvoiceNumber") Then
+                            If InvHdrRow.IsNull("QBInvoiceNumber") Then
                                 QBInvoiceNo = ""
                             Else
-                                QBInvoiceNo = CType(RowNo("QBInvoiceNumber"), String)
+                                QBInvoiceNo = CType(InvHdrRow("QBInvoiceNumber"), String)
                             End If
 
-                            If RowNo.IsNull("QBTxnID") Then
+                            If InvHdrRow.IsNull("QBTxnID") Then
                                 QBInvoiceTxnID = ""
                             Else
-                                QBInvoiceTxnID = CType(RowNo("QBTxnID"), String)
+                                QBInvoiceTxnID = CType(InvHdrRow("QBTxnID"), String)
                             End If
 
 
@@ -498,19 +495,12 @@ Public Class frmMain
     End Sub
     Private Sub InitMe()
         Try
-            Dim dFrmDate As Date
-            Dim CurrDate As Date = Date.Today
-            dFrmDate = Nothing
             cmbFilter.SelectedIndex = 0
             dtpFrom.Format = DateTimePickerFormat.Custom
             dtpFrom.CustomFormat = "dd-MMM-yyyy"
 
             dtpTo.Format = DateTimePickerFormat.Custom
             dtpTo.CustomFormat = "dd-MMM-yyyy"
-            Dim vWeekDay As Integer
-            vWeekDay = DatePart(DateInterval.Weekday, Today, Microsoft.VisualBasic.FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1)
-            dFrmDate = DateAdd(DateInterval.Weekday, 7 - vWeekDay, Today)
-            dFrmDate = DateAdd(DateInterval.Day, -6, dFrmDate)
             dtpFrom.Value = DateAdd(DateInterval.Day, -7, Date.Today)
             dtpTo.Value = Today
 
@@ -674,7 +664,6 @@ Public Class frmMain
         Dim TotalInvoices As Integer = 0
 
         TotalInvoices = dtInvHdr.Rows.Count
-        CurrentRow = 0
         ' Each invoice has its own Try, so a failure is logged and the loop moves on. CurrentRow
         ' advances either way, so progress still reaches the total.
         For Each drowCurrentInvHdr In dtInvHdr.Rows
@@ -781,7 +770,7 @@ LastLine:
     End Sub
 
     Private Sub AddPayment(ByVal QBInvTxnID As String, ByVal InvoiceNo As String, ByVal CustomerListID As String, ByVal InvPayment As DataView)
-        Dim ThisRows As DataRow
+        Dim PaymentRow As DataRow
         Dim ItmCount As Integer
         Dim IsPaymentFound As Boolean = False
         Dim PaymentRefNum As String = Nothing
@@ -792,40 +781,40 @@ LastLine:
             General.WriteReportFile("---------------------")
 
             For ItmCount = 0 To InvPayment.Count - 1
-                ThisRows = InvPayment(ItmCount).Row
+                PaymentRow = InvPayment(ItmCount).Row
 
                 ' A payment without a QBTxnID is always added. When the lookup succeeds and
                 ' IsPaymentFound stays False, qbXML 6 and above modify the payment in place using
                 ' PaymentRefNum. Older versions delete the payment and add it again only if the
                 ' delete succeeded. When IsPaymentFound is True nothing is sent. When the lookup
                 ' itself fails, the payment is added as new.
-                If ThisRows.IsNull("QBTxnID") OrElse String.IsNullOrEmpty(ThisRows("QBTxnID").ToString) Then
-                    objQuickBooks.AddPaymentDetails(QBInvTxnID, InvoiceNo, CustomerListID, ThisRows)
+                If PaymentRow.IsNull("QBTxnID") OrElse String.IsNullOrEmpty(PaymentRow("QBTxnID").ToString) Then
+                    objQuickBooks.AddPaymentDetails(QBInvTxnID, InvoiceNo, CustomerListID, PaymentRow)
                 Else
-                    If objQuickBooks.IsPaymentDetailsFound(ThisRows, IsPaymentFound, PaymentRefNum) Then
+                    If objQuickBooks.IsPaymentDetailsFound(PaymentRow, IsPaymentFound, PaymentRefNum) Then
                         If Not IsPaymentFound Then
                             If (objQuickBooks.QBXMLMajorVersion >= 6) Then
-                                objQuickBooks.UpdatePaymentDetails(QBInvTxnID, InvoiceNo, CustomerListID, ThisRows, PaymentRefNum)
+                                objQuickBooks.UpdatePaymentDetails(QBInvTxnID, InvoiceNo, CustomerListID, PaymentRow, PaymentRefNum)
                             Else
-                                If objQuickBooks.DelPaymentDetails(InvoiceNo, ThisRows) Then
-                                    objQuickBooks.AddPaymentDetails(QBInvTxnID, InvoiceNo, CustomerListID, ThisRows)
+                                If objQuickBooks.DelPaymentDetails(InvoiceNo, PaymentRow) Then
+                                    objQuickBooks.AddPaymentDetails(QBInvTxnID, InvoiceNo, CustomerListID, PaymentRow)
                                 End If
                             End If
                         End If
                     Else
-                        objQuickBooks.AddPaymentDetails(QBInvTxnID, InvoiceNo, CustomerListID, ThisRows)
+                        objQuickBooks.AddPaymentDetails(QBInvTxnID, InvoiceNo, CustomerListID, PaymentRow)
                     End If
                 End If
             Next
         End If
     End Sub
 
-    Private Sub ShowPaymentFailureLog(ByVal ShowModel As Boolean)
+    Private Sub ShowPaymentFailureLog(ByVal ShowModal As Boolean)
         Try
             Dim vBox As New frmLogViewer(General.PaymentDetailsFailedLogFile)
             vBox.Text = "Failed Invoice Payment Export Details"
             ' After an export the log opens modally, so the grid refresh waits until it is closed.
-            If ShowModel Then
+            If ShowModal Then
                 vBox.ShowDialog()
             Else
                 vBox.Show()
@@ -837,9 +826,6 @@ LastLine:
     Private Sub OpenReportFile()
         Try
 
-            Dim viProc As System.Diagnostics.ProcessStartInfo
-            viProc = New System.Diagnostics.ProcessStartInfo
-            viProc.FileName = General.ReportFileName
             ' The report opens in the program associated with its file type. A missing file or any
             ' other error is ignored.
             System.Diagnostics.Process.Start(General.ReportFileName)
@@ -989,8 +975,6 @@ LastLine:
     ''' locked.
     ''' </summary>
     Private Sub dgInv_CellBeginEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellCancelEventArgs) Handles dgInv.CellBeginEdit
-        Dim Row As Integer
-
         Try
 
             If dgInv.CurrentRow.Cells("chkPen").Value IsNot Nothing Then

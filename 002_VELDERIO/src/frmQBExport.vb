@@ -14,12 +14,10 @@ Public Class frmQBExport
     ''' Opens QuickBooks only to load the expense accounts, then closes it. This local hides the
     ''' WithEvents field, so no QuickBooks events are handled during this load.
     ''' </summary>
-    Private Sub frmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmQBExport_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         objWS = New VELDERIOWebService.VELDERIOService
 
         Dim objQuickBooks As clsQuickBooks = Nothing
-        Dim datSource As DataTable = Nothing
-        Dim ds As DataSet = Nothing
 
         Try
             Dim New_DataTable As New DataTable
@@ -64,7 +62,7 @@ Public Class frmQBExport
     ''' The field is normally Nothing after an export. This only closes a session an export left
     ''' open, and close errors are ignored because the form is going away.
     ''' </summary>
-    Private Sub frmMain_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub frmQBExport_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         Try
             If objQuickBooks IsNot Nothing Then
                 objQuickBooks.CloseQuickBooks()
@@ -321,18 +319,10 @@ Public Class frmQBExport
         Try
             Me.Text = ApplicationName
 
-            Dim strFDay As DateTime
-
-            strFDay = Nothing
             dtpFrom.Format = DateTimePickerFormat.Custom
             dtpFrom.CustomFormat = "dd-MMM-yyyy"
             dtpTo.Format = DateTimePickerFormat.Custom
             dtpTo.CustomFormat = "dd-MMM-yyyy"
-
-            Dim intDayOfWeek As Integer
-            intDayOfWeek = DatePart(DateInterval.Weekday, Today, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1)
-            strFDay = DateAdd(DateInterval.Weekday, 7 - intDayOfWeek, Today)
-            strFDay = DateAdd(DateInterval.Day, -6, strFDay)
 
             ' The default range is the seven days before today through today, e.g. today the 15th
             ' gives the 8th to the 15th.
