@@ -84,7 +84,7 @@ Public Class UpdateTests
     ''' own (its settings kept in the work folder) and logs in to company 1 through the login window.
     ''' </summary>
     Private Sub StartProgram(ByVal pURL As String)
-        Dim bin As String = Path.Combine(Root, "002_VELDERIO", "src", "bin", "Debug", "net48")
+        Dim bin As String = Path.Combine(Root, "VELDERIO", "bin", "Debug", "net48")
         Directory.CreateDirectory(app)
         For Each sFile As String In Directory.GetFiles(bin)
             File.Copy(sFile, Path.Combine(app, Path.GetFileName(sFile)))
